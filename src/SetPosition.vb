@@ -1,0 +1,112 @@
+Partial Public Class SetPosition
+
+    Public Sub New()
+        MyBase.New()
+
+        'この呼び出しは、Windows フォーム デザイナで必要です。
+        InitializeComponent()
+
+        'InitializeComponent() 呼び出しの後で初期化を追加します。
+
+    End Sub
+
+    ''' <summary>
+    ''' ePosition and nPosition change only when parsing succeeds.
+    ''' </summary>
+    Public ePosition As String
+    Public nPosition As String
+    Friend MapKind As eMAPKind
+
+    Private Sub cmdCANCEL_Click( _
+    ByVal sender As System.Object, _
+    ByVal e As System.EventArgs) Handles cmdCANCEL.Click
+
+        Me.Close()
+
+    End Sub
+
+    Private Sub cmdOK_Click( _
+    ByVal sender As System.Object, _
+    ByVal e As System.EventArgs) Handles cmdOK.Click
+
+        ' Any state other than Tokyo checked maps to Wgs87.
+        If rbTOKYO.Checked = True Then
+            MapKind = eMAPKind.Tokyo
+        Else
+            MapKind = eMAPKind.Wgs87
+        End If
+
+        Dim Deg As String
+        Dim Min As String
+        Dim Sec As String
+        Dim openBracketIndex As Integer
+        Dim degIndex As Integer
+        Dim minIndex As Integer
+        Dim secIndex As Integer
+        ' Japanese text is recognised only by 東経, but latitude is read first, after 北緯.
+        If txtPosition.Text.IndexOf("東経") > -1 Then
+            ' Plus 2 skips the two-character marker.
+            openBracketIndex = txtPosition.Text.IndexOf("北緯") + 2
+            degIndex = txtPosition.Text.IndexOf("度", openBracketIndex) + 1
+            ' The length drops the trailing marker: for "北緯35度40分12秒", start is 2 and degIndex is
+            ' 5, so Deg is "35".
+            Deg = txtPosition.Text.Substring(openBracketIndex, degIndex - openBracketIndex - 1)
+            minIndex = txtPosition.Text.IndexOf("分", degIndex) + 1
+            Min = txtPosition.Text.Substring(degIndex, minIndex - degIndex - 1)
+            secIndex = txtPosition.Text.IndexOf("秒", minIndex) + 1
+            Sec = txtPosition.Text.Substring(minIndex, secIndex - minIndex - 1)
+            ' Result has the form "35.40.12" with the unit markers removed.
+            Me.nPosition = Deg & "." & Min & "." & Sec
+
+            openBracketIndex = txtPosition.Text.IndexOf("東経") + 2
+            degIndex = txtPosition.Text.IndexOf("度", openBracketIndex) + 1
+            Deg = txtPosition.Text.Substring(openBracketIndex, degIndex - openBracketIndex - 1)
+            minIndex = txtPosition.Text.IndexOf("分", degIndex) + 1
+            Min = txtPosition.Text.Substring(degIndex, minIndex - degIndex - 1)
+            secIndex = txtPosition.Text.IndexOf("秒", minIndex) + 1
+            Sec = txtPosition.Text.Substring(minIndex, secIndex - minIndex - 1)
+            Me.ePosition = Deg & "." & Min & "." & Sec
+        ElseIf txtPosition.Text.IndexOf("E") > -1 Then
+            degIndex = txtPosition.Text.IndexOf("E") + 1
+            minIndex = txtPosition.Text.IndexOf("°", degIndex) + 1
+            Deg = txtPosition.Text.Substring(degIndex, minIndex - degIndex - 1)
+            secIndex = txtPosition.Text.IndexOf("′", minIndex) + 1
+            Min = txtPosition.Text.Substring(minIndex, secIndex - minIndex - 1)
+            Dim malformedCharacterIndex As Integer = txtPosition.Text.IndexOf("″", secIndex) + 1
+            Sec = txtPosition.Text.Substring(secIndex, malformedCharacterIndex - secIndex - 1)
+            Me.ePosition = Deg & "." & Min & "." & Sec
+
+            degIndex = txtPosition.Text.IndexOf("N") + 1
+            minIndex = txtPosition.Text.IndexOf("°", degIndex) + 1
+            Deg = txtPosition.Text.Substring(degIndex, minIndex - degIndex - 1)
+            secIndex = txtPosition.Text.IndexOf("′", minIndex) + 1
+            Min = txtPosition.Text.Substring(minIndex, secIndex - minIndex - 1)
+            malformedCharacterIndex = txtPosition.Text.IndexOf("″", secIndex) + 1
+            Sec = txtPosition.Text.Substring(secIndex, malformedCharacterIndex - secIndex - 1)
+            Me.nPosition = Deg & "." & Min & "." & Sec
+        Else
+            MsgBox("フォーマットが違います")
+            ' cmdOK carries DialogResult.OK, so without resetting to None the dialog would close
+            ' and report OK after a rejected format.
+            Me.DialogResult = DialogResult.None
+            Return
+        End If
+
+        Me.Close()
+
+    End Sub
+
+    Private Sub txtPosition_TextChanged( _
+    ByVal sender As System.Object, _
+    ByVal e As System.EventArgs) Handles txtPosition.TextChanged
+
+        ' OK stays disabled until text is entered, matching its designer default.
+        If txtPosition.Text <> "" Then
+            cmdOK.Enabled = True
+        Else
+            cmdOK.Enabled = False
+        End If
+
+    End Sub
+
+End Class
