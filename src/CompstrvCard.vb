@@ -1,0 +1,29 @@
+''' <summary>
+''' かな順の並び替え。ヨミ(SordString)の文字コード順、同じヨミはメモリ番号の小さい順。
+''' </summary>
+Public Class CompstrvCard
+    Implements IComparer
+
+    Public Function Compare(ByVal x As Object, ByVal y As Object) As Integer Implements IComparer.Compare
+        Dim a As strvCard = x
+        Dim b As strvCard = y
+        Dim r As Integer = String.CompareOrdinal(a.SordString, b.SordString)
+        If r <> 0 Then Return r
+        Return Val(a.XReducation).CompareTo(Val(b.XReducation))
+    End Function
+End Class
+
+''' <summary>
+''' グループ番号(XGno)順、同じグループはメモリ番号(XReducation)順。どちらも数値として比べる。
+''' </summary>
+Public Class CompstrvCardGroup
+    Implements IComparer
+
+    Public Function Compare(ByVal x As Object, ByVal y As Object) As Integer Implements IComparer.Compare
+        Dim a As strvCard = x
+        Dim b As strvCard = y
+        Dim r As Integer = Val(a.XGno).CompareTo(Val(b.XGno))
+        If r <> 0 Then Return r
+        Return Val(a.XReducation).CompareTo(Val(b.XReducation))
+    End Function
+End Class
