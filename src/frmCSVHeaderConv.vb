@@ -116,7 +116,7 @@ Public Class frmCSVHeaderConv
                     ' Ask before taking a column from a checked row. Declining leaves that row as
                     ' is and unchecks this one.
                     If ListView1.Items(j).Checked Then
-                        sm = hdr2s(j) + "は" + hdr1s(j) + "に割り当てられています。" + vbNewLine + hdr1s(j) + "への割り当てを解除してもよろしいですか?"
+                        sm = hdr2s(f.index) + "は" + hdr1s(j) + "に割り当てられています。" + vbNewLine + hdr1s(j) + "への割り当てを解除してもよろしいですか?"
                         If MsgBox(sm, MsgBoxStyle.YesNo) = MsgBoxResult.Yes Then
                             ListView1.Items(j).SubItems(1).Text = ""
                             ListView1.Items(j).Checked = False

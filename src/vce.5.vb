@@ -524,8 +524,7 @@ lbl_continue:
 
         Dim Reg As New clsConfig("Open")
         Dim ercd As Integer
-        ' The last folder used is remembered: the path up to the last backslash of the chosen
-        ' file.
+        ' The last folder used is remembered: the folder of the chosen file.
         Dim dn As String = Reg("Path")
 
         If dn <> "" Then
@@ -538,8 +537,7 @@ lbl_continue:
         Me.OpenFileDialog1.FilterIndex = 1
         If dn <> "" Then Me.OpenFileDialog1.InitialDirectory = dn
         If Me.OpenFileDialog1.ShowDialog() = DialogResult.OK Then
-            Reg("Path") = Me.OpenFileDialog1.FileName. _
-                Substring(0, Me.OpenFileDialog1.FileName.LastIndexOf("\"c)) '#9-3
+            Reg("Path") = Path.GetDirectoryName(Me.OpenFileDialog1.FileName) '#9-3
             fname = Me.OpenFileDialog1.FileName
             Dim Model As Models = CheckModels(Me.OpenFileDialog1.FileName)
             Select Case Model

@@ -84,7 +84,7 @@ Partial Public Class vce
             If fca.accept Then
                 cs("Accept") = "OK"
             Else
-                Me.Close()
+                Me.BeginInvoke(New MethodInvoker(AddressOf Close))
                 Exit Sub
             End If
         End If
@@ -499,6 +499,7 @@ Partial Public Class vce
 
     Private Sub mnuVer21_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuVer21.Click
         Dim fno As Integer
+        Dim fname As String
 
         Dim cs As clsConfig
         Dim Path As String
@@ -521,6 +522,7 @@ Partial Public Class vce
             Exit Sub '中断
         End If
         fname = SaveFileDialog1.FileName
+        cs("Path") = System.IO.Path.GetDirectoryName(fname)
 
 
         '表示順ソート

@@ -33,6 +33,14 @@ Partial Public Class vce
             f.GroupeNumber = Gn
             If f.ShowDialog() = DialogResult.OK Then
                 TabControl1.SelectedTab.Text = f.GroupeNumber + " " + f.GroupeName
+                ' The new name reaches GroupName and the Categories of every card, as subEdit does.
+                GroupName(Gn) = f.GroupeName
+                For i As Integer = 0 To vcds.Count - 1
+                    Dim csg As strvCard = vcds(i)
+                    csg.Categories = GroupName(csg.XGno)
+                    vcds(i) = csg
+                Next
+                ListDisp()
             End If
             f = Nothing
             ' The edit flag is set even when the dialog is cancelled.
@@ -99,6 +107,7 @@ Partial Public Class vce
         SaveFileDialog1.RestoreDirectory = True
         If SaveFileDialog1.ShowDialog() = DialogResult.OK Then
             File = SaveFileDialog1.FileName
+            cf("Path") = System.IO.Path.GetDirectoryName(File)
             subCSVSave(File, ef)
         End If
     End Sub

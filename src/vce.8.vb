@@ -74,9 +74,9 @@ Partial Public Class vce
                     ' Trim(Chr(&H22)) only removes quotes at the very ends.
                     reducation = valv(cvz(0)).Trim(Chr(&H22)).Trim()
                     Try
-                        ' CInt is used only to reject non-numeric memory numbers. The stored
-                        ' XReducation is the trimmed text, not the converted number. One bad row
-                        ' aborts the whole import.
+                        ' CInt rejects non-numeric memory numbers, and the checked number marks
+                        ' the slot. The stored XReducation is the trimmed text, not the converted
+                        ' number. One bad row aborts the whole import.
                         indx = CInt(reducation)
                     Catch ex As Exception
                         MsgBox(reducation & vbCrLf & "レコード" & cnt & _
@@ -87,7 +87,7 @@ Partial Public Class vce
                         Return Nothing
                     End Try
                     tmpvCard.XReducation = reducation
-                    mems(valv(cvz(0))) = True
+                    mems(indx) = True
                 End If
 
                 If (cvz(1) > -1) AndAlso (cvz(1) <= valv.Length - 1) Then
@@ -452,7 +452,7 @@ Partial Public Class vce
         If OpenFileDialog1.ShowDialog() = DialogResult.OK Then
             ' The folder is saved before the file is read, so it is remembered even when the
             ' import fails. For example, C:\data\a.csv stores C:\data.
-            config.Item("Path") = OpenFileDialog1.FileName.Substring(0, OpenFileDialog1.FileName.LastIndexOf("\"))
+            config.Item("Path") = Path.GetDirectoryName(OpenFileDialog1.FileName)
             fnm = OpenFileDialog1.FileName
             vcds = ReadvCSV(OpenFileDialog1.FileName, ercd)
             ' On failure the remaining steps are skipped, so the menus, toolbar and list keep

@@ -1,3 +1,4 @@
+Imports System.Linq
 Imports System.Reflection
 
 ' The forms share one display and one message loop: the tests run one at a time.
@@ -9,18 +10,37 @@ Imports System.Reflection
 ''' </summary>
 Module Helpers
 
-    Private ReadOnly Answers As New Queue(Of KeyValuePair(Of Func(Of Form, Boolean), Action(Of Form)))
+    Private ReadOnly Answers As New Queue(Of Object)
     Private ReadOnly Handled As New List(Of Form)
-    Private WithEvents Ticker As Timer
+    Private ReadOnly Waiting As New Dictionary(Of Form, Integer)
+    Private ReadOnly Unexpected As New List(Of String)
+    Private WithEvents Watchdog As Timer
 
     ''' <summary>
     ''' Queues an answer for the next shown form that matches; answers are given in queue order.
+    ''' Each answer has its own timer, so a dialog opened by an answer is answered too.
     ''' </summary>
     Sub Expect(ByVal match As Func(Of Form, Boolean), ByVal answer As Action(Of Form))
-        Answers.Enqueue(New KeyValuePair(Of Func(Of Form, Boolean), Action(Of Form))(match, answer))
-        If Ticker Is Nothing Then
-            Ticker = New Timer With {.Interval = 50}
-            Ticker.Start()
+        Dim entry As New Object
+        Answers.Enqueue(entry)
+        Dim t As New Timer With {.Interval = 50}
+        AddHandler t.Tick,
+            Sub()
+                If Answers.Count = 0 OrElse Answers.Peek() IsNot entry Then Exit Sub
+                For Each f As Form In Application.OpenForms.Cast(Of Form).ToArray()
+                    If f.Visible AndAlso Not Handled.Contains(f) AndAlso match(f) Then
+                        t.Stop()
+                        Handled.Add(f)
+                        Answers.Dequeue()
+                        answer(f)
+                        Exit Sub
+                    End If
+                Next
+            End Sub
+        t.Start()
+        If Watchdog Is Nothing Then
+            Watchdog = New Timer With {.Interval = 100}
+            Watchdog.Start()
         End If
     End Sub
 
@@ -34,9 +54,9 @@ Module Helpers
     Sub ExpectMsgBox(ByVal result As DialogResult, Optional ByVal shown As List(Of String) = Nothing)
         Expect(Function(f) f.GetType().Name = "MessageBoxForm",
                Sub(f)
-                   If shown IsNot Nothing Then shown.Add(CStr(f.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(f)))
+                   If shown IsNot Nothing Then shown.Add(CStr(GetField(f, "msgbox_text")))
                    For Each c As Control In f.Controls
-                       If TypeOf c Is Button AndAlso CType(c, Button).DialogResult = result Then
+                       If TypeOf c Is Button AndAlso c.Text = result.ToString() Then
                            CType(c, Button).PerformClick()
                            Exit Sub
                        End If
@@ -45,34 +65,44 @@ Module Helpers
     End Sub
 
     ''' <summary>
-    ''' Answers the next file dialog with the given path.
+    ''' Answers the next open or save dialog with the given path, typed into its file name box.
     ''' </summary>
     Sub ExpectFile(ByVal path As String)
-        Expect(Function(f) f.GetType().Name = "FileDialogForm" OrElse f.GetType().Name = "DialogForm",
+        Expect(Function(f) f.GetType().Name = "DialogForm",
                Sub(f)
-                   Dim fd As Object = f.GetType().GetField("owner", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(f)
-                   Dim combo As ComboBox = CType(fd.GetType().GetField("fileNameComboBox", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(fd), ComboBox)
-                   combo.Text = path
-                   CType(fd.GetType().GetField("openSaveButton", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(fd), Button).PerformClick()
+                   Dim fd As Object = GetField(f, "owner")
+                   CType(GetField(fd, "fileNameComboBox"), ComboBox).Text = path
+                   CType(GetField(fd, "openSaveButton"), Button).PerformClick()
                End Sub)
     End Sub
 
     ''' <summary>
-    ''' True when every queued answer was given.
+    ''' Closes a dialog that no answer takes within ten seconds, so a test fails instead of hanging.
     ''' </summary>
-    Function AllAnswered() As Boolean
-        Return Answers.Count = 0
-    End Function
-
-    Private Sub Ticker_Tick(ByVal sender As Object, ByVal e As EventArgs) Handles Ticker.Tick
-        If Answers.Count = 0 Then Exit Sub
-        For Each f As Form In Application.OpenForms
-            If f.Visible AndAlso Not Handled.Contains(f) AndAlso Answers.Peek().Key(f) Then
-                Handled.Add(f)
-                Answers.Dequeue().Value.Invoke(f)
-                Exit Sub
+    Private Sub Watchdog_Tick(ByVal sender As Object, ByVal e As EventArgs) Handles Watchdog.Tick
+        For Each f As Form In Application.OpenForms.Cast(Of Form).ToArray()
+            If f.Modal AndAlso f.Visible Then
+                Waiting(f) = If(Waiting.ContainsKey(f), Waiting(f), 0) + 1
+                If Waiting(f) = 100 Then
+                    Unexpected.Add(f.GetType().Name)
+                    f.Close()
+                End If
             End If
         Next
+    End Sub
+
+    ''' <summary>
+    ''' Checks that every queued answer was given and no other dialog appeared, then starts afresh.
+    ''' </summary>
+    Sub Done()
+        Dim left As Integer = Answers.Count
+        Dim others As String = String.Join(",", Unexpected)
+        Answers.Clear()
+        Unexpected.Clear()
+        Handled.Clear()
+        Waiting.Clear()
+        Assert.Equal("", others)
+        Assert.Equal(0, left)
     End Sub
 
     ''' <summary>
@@ -88,14 +118,28 @@ Module Helpers
     End Function
 
     ''' <summary>
+    ''' Starts the main window and opens a file through File > 開く.
+    ''' </summary>
+    Function OpenMain(ByVal file As String) As vce
+        Dim f As vce = StartMain()
+        ExpectFile(file)
+        CallOn(f, "OpenSub")
+        Return f
+    End Function
+
+    ''' <summary>
     ''' Calls a member of the form the way its menus do; Private members included.
     ''' </summary>
-    Function CallOn(ByVal target As Object, ByVal name As String, ParamArray args() As Object) As Object
-        Return target.GetType().InvokeMember(name, BindingFlags.InvokeMethod Or BindingFlags.Public Or BindingFlags.NonPublic Or BindingFlags.Instance, Nothing, target, args)
+    Function CallOn(ByVal target As Object, ByVal name As String, ByVal ParamArray args() As Object) As Object
+        Return target.GetType().InvokeMember(name, BindingFlags.InvokeMethod Or BindingFlags.Public Or BindingFlags.NonPublic Or BindingFlags.Instance Or BindingFlags.Static, Nothing, target, args)
     End Function
 
     Function GetField(ByVal target As Object, ByVal name As String) As Object
-        Return target.GetType().GetField(name, BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(target)
+        Dim t As Type = target.GetType()
+        Do While t.GetField(name, BindingFlags.Public Or BindingFlags.NonPublic Or BindingFlags.Instance) Is Nothing
+            t = t.BaseType
+        Loop
+        Return t.GetField(name, BindingFlags.Public Or BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(target)
     End Function
 
     ''' <summary>
@@ -114,6 +158,15 @@ Module Helpers
     End Function
 
     ''' <summary>
+    ''' Selects the list rows whose memory number is given.
+    ''' </summary>
+    Sub SelectRows(ByVal f As vce, ByVal ParamArray numbers() As String)
+        For Each item As ListViewItem In f.ListView1.Items
+            item.Selected = numbers.Contains(item.Text)
+        Next
+    End Sub
+
+    ''' <summary>
     ''' A new empty folder for one test's files.
     ''' </summary>
     Function NewFolder() As String
@@ -126,5 +179,18 @@ Module Helpers
         Dim p As String = Path.Combine(folder, name)
         File.WriteAllText(p, String.Join(vbCrLf, lines) & vbCrLf)
         Return p
+    End Function
+
+    ''' <summary>
+    ''' A small au file: three cards in two groups.
+    ''' </summary>
+    Function AuFile(ByVal folder As String) As String
+        Return WriteFile(folder, "au.vcf",
+            "BEGIN:VCARD", "VERSION:3.0", "N:山田太郎;;;;", "SORT-STRING:ﾔﾏﾀﾞﾀﾛｳ", "TEL;TYPE=CELL:09011112222",
+            "ADR;TYPE=HOME:;東京都千代田区;;;;;", "X-REDUCTION:5", "X-GNO:1", "CATEGORIES:友人", "END:VCARD",
+            "BEGIN:VCARD", "VERSION:3.0", "N:阿部花子;;;;", "SORT-STRING:ｱﾍﾞﾊﾅｺ", "TEL;TYPE=HOME:0312345678",
+            "X-REDUCTION:2", "X-GNO:0", "END:VCARD",
+            "BEGIN:VCARD", "VERSION:3.0", "N:石井一郎;;;;", "SORT-STRING:ｲｼｲｲﾁﾛｳ", "X-REDUCTION:7", "X-GNO:1",
+            "CATEGORIES:友人", "END:VCARD")
     End Function
 End Module
