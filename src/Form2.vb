@@ -1299,14 +1299,14 @@ Public Class Form2
         Dim s() As String
         If Me.txtMEMO.Text <> "" Then
             ' LF is trimmed before CR because the text ends in CR LF, and trimming CR first would
-            ' stop at the LF. Lines are split on CR and joined with "\N".
-            s = CStr(Me.txtMEMO.Text).Trim(CChar(Chr(10))).Trim(CChar(Chr(13))).Split(CChar(Chr(13)))
+            ' stop at the LF. Lines are split on CR LF and joined with "\N".
+            s = Split(CStr(Me.txtMEMO.Text).Trim(CChar(Chr(10))).Trim(CChar(Chr(13))), vbCrLf)
             vCard.Note = Join(s, "\N")
         End If
 
         'XHobby        'My追加
         If Me.txtHOBBY.Text <> "" Then
-            s = CStr(Me.txtHOBBY.Text).Trim(CChar(Chr(10))).Trim(CChar(Chr(13))).Split(CChar(Chr(13)))
+            s = Split(CStr(Me.txtHOBBY.Text).Trim(CChar(Chr(10))).Trim(CChar(Chr(13))), vbCrLf)
             vCard.XHobby = Join(s, "\N")
         End If
 
@@ -1417,8 +1417,10 @@ Public Class Form2
             vCard.Rev = vCard.Rev & "000000Z"
         End If
 
-        ' Cleared before Close so that Form2_Closing lets the form go.
+        ' Cleared before Close so that Form2_Closing lets the form go. The result is set again:
+        ' a close check run when the button set it (as Mono does) was cancelled and cleared it.
         Me.ChangeFlag = False
+        Me.DialogResult = Windows.Forms.DialogResult.OK
         Me.Close()
     End Sub
 
