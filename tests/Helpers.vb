@@ -86,6 +86,8 @@ Module Helpers
                 If Waiting(f) = 100 Then
                     Unexpected.Add(f.GetType().Name)
                     f.Close()
+                ElseIf Waiting(f) = 150 Then
+                    f.Dispose()
                 End If
             End If
         Next
@@ -111,6 +113,8 @@ Module Helpers
     Function StartMain() As vce
         Dim cs As New clsConfig("Programs")
         If cs("Accept") <> "OK" Then Expect(Of frmCaution)(Sub(c) c.cmdAccept.PerformClick())
+        ' A new process starts with no cards.
+        vcds = Nothing
         Dim f As New vce
         f.Show()
         Application.DoEvents()
