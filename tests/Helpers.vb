@@ -31,6 +31,8 @@ Module Helpers
                     If f.Visible AndAlso Not Handled.Contains(f) AndAlso match(f) Then
                         t.Stop()
                         Handled.Add(f)
+                        ' A dialog component shows the same form each time it is opened.
+                        AddHandler f.VisibleChanged, Sub() Handled.Remove(f)
                         Answers.Dequeue()
                         answer(f)
                         Exit Sub
