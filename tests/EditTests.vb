@@ -1,24 +1,6 @@
-Imports System.Drawing
 Imports System.Linq
 
 Public Class EditTests
-
-    ''' <summary>
-    ''' One card with every field the record dialog shows, a 2x3 picture among them.
-    ''' </summary>
-    Private Function FullCard(ByVal folder As String) As String
-        Dim png As New MemoryStream
-        Using b As New Bitmap(2, 3)
-            b.Save(png, Imaging.ImageFormat.Png)
-        End Using
-        Return WriteFile(folder, "full.vcf",
-            "BEGIN:VCARD", "VERSION:3.0", "N:山田太郎;;;;", "SORT-STRING:ﾔﾏﾀﾞﾀﾛｳ", "TEL;TYPE=CELL,PREF:09011112222",
-            "EMAIL;TYPE=WORK:taro@example.jp", "ADR;TYPE=HOME:;東京都千代田区;;;;;", "URL:http://example.jp/",
-            "BDAY:19800321", "X-CONSTELLATION:ARISE", "X-BLOODTYPE:AB", "NOTE:一行目\N二行目", "X-REDUCTION:5",
-            "X-GNO:1", "CATEGORIES:友人", "GEO:datum=1&unit=0&lat=+35.40.12.50&lon=+139.45.30.25&fm=0",
-            "CLASS:PRIVATE", "REV:20260101T120000Z", "PHOTO;ENCODING=b;TYPE=PNG:" & Convert.ToBase64String(png.ToArray()),
-            "END:VCARD")
-    End Function
 
     <Fact>
     Sub AddedCardTakesTheLowestFreeNumberAndItsReadingFromTheName()
@@ -70,7 +52,7 @@ Public Class EditTests
             Done()
             Assert.Equal(New Object() {"5", "1-友人", "山田太郎", "ﾔﾏﾀﾞﾀﾛｳ", "09011112222", "携帯電話", True, "taro@example.jp", "仕事",
                 "東京都千代田区", "自宅", "http://example.jp/", "19800321", 1, "AB", "一行目" & vbCrLf & "二行目" & vbCrLf,
-                "35.40.12.50", "139.45.30.25", "測地系 : Tokyo97(旧日本測地系)", True, "2026/01/01  12:00:00", New Size(2, 3)}, shown.ToArray())
+                "35.40.12.50", "139.45.30.25", "測地系 : Tokyo97(旧日本測地系)", True, "2026/01/01  12:00:00", New Drawing.Size(2, 3)}, shown.ToArray())
             Dim c As strvCard = CType(vcds(0), strvCard)
             Assert.Equal("08099998888", c.Tel(0).Item)
             Assert.Equal({"CELL", "PREF"}, c.Tel(0).Types)

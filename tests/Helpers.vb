@@ -199,4 +199,21 @@ Module Helpers
             "BEGIN:VCARD", "VERSION:3.0", "N:石井一郎;;;;", "SORT-STRING:ｲｼｲｲﾁﾛｳ", "X-REDUCTION:7", "X-GNO:1",
             "CATEGORIES:友人", "END:VCARD")
     End Function
+
+    ''' <summary>
+    ''' One card with every field the record dialog shows, a 2x3 picture among them.
+    ''' </summary>
+    Function FullCard(ByVal folder As String) As String
+        Dim png As New MemoryStream
+        Using b As New Drawing.Bitmap(2, 3)
+            b.Save(png, Drawing.Imaging.ImageFormat.Png)
+        End Using
+        Return WriteFile(folder, "full.vcf",
+            "BEGIN:VCARD", "VERSION:3.0", "N:山田太郎;;;;", "SORT-STRING:ﾔﾏﾀﾞﾀﾛｳ", "TEL;TYPE=CELL,PREF:09011112222",
+            "EMAIL;TYPE=WORK:taro@example.jp", "ADR;TYPE=HOME:;東京都千代田区;;;;;", "URL:http://example.jp/",
+            "BDAY:19800321", "X-CONSTELLATION:ARISE", "X-BLOODTYPE:AB", "NOTE:一行目\N二行目", "X-REDUCTION:5",
+            "X-GNO:1", "CATEGORIES:友人", "GEO:datum=1&unit=0&lat=+35.40.12.50&lon=+139.45.30.25&fm=0",
+            "CLASS:PRIVATE", "REV:20260101T120000Z", "PHOTO;ENCODING=b;TYPE=PNG:" & Convert.ToBase64String(png.ToArray()),
+            "END:VCARD")
+    End Function
 End Module
