@@ -65,7 +65,7 @@ Namespace Assistor.Tool
             For Each c As Char In s
                 Select Case c
                     Case "ぁ"c To "ゖ"c, "ァ"c To "ヺ"c, "ー"c, "ｦ"c To "ﾟ"c
-                    Case "0"c To "9"c, "A"c To "Z"c, "a"c To "z"c, " "c
+                    Case "0"c To "9"c, "A"c To "Z"c, "a"c To "z"c
                         If Not HalfCharEnabled Then Return False
                     Case Else
                         Return False
