@@ -77,7 +77,8 @@ Partial Public Class vce
         '注意書きの確認
         Dim cs As New clsConfig("Programs")
         ' The caution dialog appears until it is accepted once. Declining closes the form and
-        ' skips the rest of the setup.
+        ' skips the rest of the setup; the close is queued, because closing a form inside its
+        ' Load throws under Mono.
         If cs("Accept") <> "OK" Then
             Dim fca As New frmCaution
             fca.ShowDialog()
