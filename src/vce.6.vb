@@ -188,17 +188,7 @@ Partial Public Class vce
 
             If CalBuff.ShowDialog() = Windows.Forms.DialogResult.OK Then
                 vcds(i) = CalBuff.vCard
-                For j = 0 To vcds.Count - 1
-                    ' After an edit, every card's Categories is re-read from GroupName by its
-                    ' group number, so all cards carry the current group names. With GroupName
-                    ' sized in Load, XGno must convert to a number from 0 to 19. The card is
-                    ' copied out, changed and stored back so the change reaches the list even if
-                    ' strvCard is a value type.
-                    Dim csg As strvCard
-                    csg = vcds(j)
-                    csg.Categories = GroupName(csg.XGno)
-                    vcds(j) = csg
-                Next j
+                subGroupNameSync()
                 ListDisp()
                 EditFlag = True
             End If
@@ -217,6 +207,21 @@ Partial Public Class vce
             End If
         End If
     End Sub
+    Private Sub subGroupNameSync()
+        Dim j As Integer
+        For j = 0 To vcds.Count - 1
+            ' After an edit, every card's Categories is re-read from GroupName by its
+            ' group number, so all cards carry the current group names. With GroupName
+            ' sized in Load, XGno must convert to a number from 0 to 19. The card is
+            ' copied out, changed and stored back so the change reaches the list even if
+            ' strvCard is a value type.
+            Dim csg As strvCard
+            csg = vcds(j)
+            csg.Categories = GroupName(csg.XGno)
+            vcds(j) = csg
+        Next j
+    End Sub
+
     Private Sub ListView1_DoubleClick(ByVal sender As System.Object, ByVal e As System.EventArgs)
         subEdit()
     End Sub

@@ -33,13 +33,9 @@ Partial Public Class vce
             f.GroupeNumber = Gn
             If f.ShowDialog() = DialogResult.OK Then
                 TabControl1.SelectedTab.Text = f.GroupeNumber + " " + f.GroupeName
-                ' The new name reaches GroupName and the Categories of every card, as subEdit does.
+                ' The new name reaches GroupName and the Categories of every card, as after an edit.
                 GroupName(Gn) = f.GroupeName
-                For i As Integer = 0 To vcds.Count - 1
-                    Dim csg As strvCard = vcds(i)
-                    csg.Categories = GroupName(csg.XGno)
-                    vcds(i) = csg
-                Next
+                subGroupNameSync()
                 ListDisp()
             End If
             f = Nothing
