@@ -14,7 +14,7 @@ Public Class CompstrvCard
 End Class
 
 ''' <summary>
-''' グループ番号(XGno)順、同じグループはメモリ番号(XReducation)順。どちらも数値として比べる。
+''' 表示順ソート: メモリ番号(XReducation)順。数値として比べる。
 ''' </summary>
 Public Class CompstrvCardGroup
     Implements IComparer
@@ -22,8 +22,6 @@ Public Class CompstrvCardGroup
     Public Function Compare(ByVal x As Object, ByVal y As Object) As Integer Implements IComparer.Compare
         Dim a As strvCard = x
         Dim b As strvCard = y
-        Dim r As Integer = Val(a.XGno).CompareTo(Val(b.XGno))
-        If r <> 0 Then Return r
         Return Val(a.XReducation).CompareTo(Val(b.XReducation))
     End Function
 End Class

@@ -340,13 +340,15 @@ Public Class Form2
                     Tmp2 = Split(Tmp(1), "\N", -1, CompareMethod.Text)
                     Me.txtADDRESS.Text = Join(Tmp2, vbNewLine)
                 End If
-                ' Only the first type decides; "POSTAL" and unknown types keep index 0.
-                Select Case vcd.Address(0).Types(0).ToLower
-                    Case "home"
-                        Me.combADRTYPE.SelectedIndex = 1
-                    Case "work"
-                        Me.combADRTYPE.SelectedIndex = 2
-                End Select
+                ' Only the first type decides; "POSTAL", unknown and missing types keep index 0.
+                If vcd.Address(0).Types IsNot Nothing Then
+                    Select Case vcd.Address(0).Types(0).ToLower
+                        Case "home"
+                            Me.combADRTYPE.SelectedIndex = 1
+                        Case "work"
+                            Me.combADRTYPE.SelectedIndex = 2
+                    End Select
+                End If
             End If
         End If
 
@@ -1298,23 +1300,22 @@ Public Class Form2
         'メモ
         Dim s() As String
         If Me.txtMEMO.Text <> "" Then
-            ' LF is trimmed before CR because the text ends in CR LF, and trimming CR first would
-            ' stop at the LF. Lines are split on CR LF and joined with "\N".
-            s = Split(CStr(Me.txtMEMO.Text).Trim(CChar(Chr(10))).Trim(CChar(Chr(13))), vbCrLf)
+            ' A Return typed under Mono gives LF alone, so CR LF is made LF first. Lines are split
+            ' on LF, with the trailing break trimmed, and joined with "\N".
+            s = Split(Replace(CStr(Me.txtMEMO.Text), vbCrLf, vbLf).Trim(CChar(Chr(10))), vbLf)
             vCard.Note = Join(s, "\N")
         End If
 
         'XHobby        'My追加
         If Me.txtHOBBY.Text <> "" Then
-            s = Split(CStr(Me.txtHOBBY.Text).Trim(CChar(Chr(10))).Trim(CChar(Chr(13))), vbCrLf)
+            s = Split(Replace(CStr(Me.txtHOBBY.Text), vbCrLf, vbLf).Trim(CChar(Chr(10))), vbLf)
             vCard.XHobby = Join(s, "\N")
         End If
 
         '誕生日
         If Me.txtBYEAR.Text <> "" Then
-            ' Parts are joined as typed with no padding, while Form2_Load reads fixed positions
-            ' yyyyMMdd.
-            vCard.BirthDay = Me.txtBYEAR.Text & Me.txtBMONTH.Text & Me.txtBDAY.Text
+            ' Month and day are padded to two digits, as Form2_Load reads fixed positions yyyyMMdd.
+            vCard.BirthDay = Me.txtBYEAR.Text & Me.txtBMONTH.Text.PadLeft(2, "0"c) & Me.txtBDAY.Text.PadLeft(2, "0"c)
         End If
 
         '星座

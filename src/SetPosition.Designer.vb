@@ -69,7 +69,6 @@ Partial Class SetPosition
         '
         'cmdOK
         '
-        Me.cmdOK.DialogResult = System.Windows.Forms.DialogResult.OK
         Me.cmdOK.Enabled = False
         Me.cmdOK.Location = New System.Drawing.Point(216, 112)
         Me.cmdOK.Name = "cmdOK"

@@ -55,8 +55,9 @@ Partial Public Class SetPosition
             Min = txtPosition.Text.Substring(degIndex, minIndex - degIndex - 1)
             secIndex = txtPosition.Text.IndexOf("秒", minIndex) + 1
             Sec = txtPosition.Text.Substring(minIndex, secIndex - minIndex - 1)
-            ' Result has the form "35.40.12" with the unit markers removed.
-            Me.nPosition = Deg & "." & Min & "." & Sec
+            ' Result has the form "35.40.12.0" with the unit markers removed: whole seconds get
+            ' ".0" hundredths, as TextMap2Zahyou and GEO need four parts.
+            Me.nPosition = Deg & "." & Min & "." & Sec & IIf(Sec.Contains("."), "", ".0")
 
             openBracketIndex = txtPosition.Text.IndexOf("東経") + 2
             degIndex = txtPosition.Text.IndexOf("度", openBracketIndex) + 1
@@ -65,7 +66,7 @@ Partial Public Class SetPosition
             Min = txtPosition.Text.Substring(degIndex, minIndex - degIndex - 1)
             secIndex = txtPosition.Text.IndexOf("秒", minIndex) + 1
             Sec = txtPosition.Text.Substring(minIndex, secIndex - minIndex - 1)
-            Me.ePosition = Deg & "." & Min & "." & Sec
+            Me.ePosition = Deg & "." & Min & "." & Sec & IIf(Sec.Contains("."), "", ".0")
         ElseIf txtPosition.Text.IndexOf("E") > -1 Then
             degIndex = txtPosition.Text.IndexOf("E") + 1
             minIndex = txtPosition.Text.IndexOf("°", degIndex) + 1
@@ -74,7 +75,7 @@ Partial Public Class SetPosition
             Min = txtPosition.Text.Substring(minIndex, secIndex - minIndex - 1)
             Dim malformedCharacterIndex As Integer = txtPosition.Text.IndexOf("″", secIndex) + 1
             Sec = txtPosition.Text.Substring(secIndex, malformedCharacterIndex - secIndex - 1)
-            Me.ePosition = Deg & "." & Min & "." & Sec
+            Me.ePosition = Deg & "." & Min & "." & Sec & IIf(Sec.Contains("."), "", ".0")
 
             degIndex = txtPosition.Text.IndexOf("N") + 1
             minIndex = txtPosition.Text.IndexOf("°", degIndex) + 1
@@ -83,16 +84,14 @@ Partial Public Class SetPosition
             Min = txtPosition.Text.Substring(minIndex, secIndex - minIndex - 1)
             malformedCharacterIndex = txtPosition.Text.IndexOf("″", secIndex) + 1
             Sec = txtPosition.Text.Substring(secIndex, malformedCharacterIndex - secIndex - 1)
-            Me.nPosition = Deg & "." & Min & "." & Sec
+            Me.nPosition = Deg & "." & Min & "." & Sec & IIf(Sec.Contains("."), "", ".0")
         Else
             MsgBox("フォーマットが違います")
-            ' cmdOK carries DialogResult.OK, so without resetting to None the dialog would close
-            ' and report OK after a rejected format.
-            Me.DialogResult = DialogResult.None
+            ' cmdOK carries no DialogResult, so the dialog stays open after a rejected format.
             Return
         End If
 
-        Me.Close()
+        Me.DialogResult = DialogResult.OK
 
     End Sub
 

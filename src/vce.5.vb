@@ -117,7 +117,6 @@ R100:
                     wk.Rev = sarr(1)
                 Case "X-REDUCTION"
                     wk.xReducation = sarr(1)
-                    mems(CInt(sarr(1))) = True
                 Case "X-HOBBY"
                     If wk.Version = "2.1" Then
                         wk.xHobby = QP2SJIS(fncNote(sfile))
@@ -336,7 +335,6 @@ R100:
                     ' An empty X-NO is read as slot 0.
                     If sarr(1) = "" Then sarr(1) = "0"
                     wk.xReducation = sarr(1)
-                    mems(CInt(sarr(1))) = True
                 Case "X-HOBBY"
                     If wk.Version = "2.1" Then
                         wk.xHobby = QP2SJIS(fncNote(sfile))

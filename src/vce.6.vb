@@ -350,8 +350,8 @@ Partial Public Class vce
             If Not scard.BirthDay Is Nothing Then If scard.BirthDay <> "" Then PrintLine(fno, "BDAY:" & scard.BirthDay)
             If Not scard.XBloodtype Is Nothing Then If scard.XBloodtype <> "" Then PrintLine(fno, "X-BLOODTYPE:" & scard.XBloodtype)
             If Not scard.XConstellation Is Nothing Then If scard.XConstellation <> "" Then PrintLine(fno, "X-CONSTELLATION:" & scard.XConstellation)
-            If Not scard.XHobby Is Nothing Then If scard.XHobby <> "" Then PrintLine(fno, "X-HOBBY:" & scard.XHobby)
-            If Not scard.Note Is Nothing Then If scard.Note <> "" Then PrintLine(fno, "NOTE:" & scard.Note)
+            If Not scard.XHobby Is Nothing Then If scard.XHobby <> "" Then PrintLine(fno, "X-HOBBY:" & Replace(scard.XHobby, vbCrLf, "\N"))
+            If Not scard.Note Is Nothing Then If scard.Note <> "" Then PrintLine(fno, "NOTE:" & Replace(scard.Note, vbCrLf, "\N"))
             If Not scard.XReducation Is Nothing Then If scard.XReducation <> "" Then PrintLine(fno, "X-REDUCTION:" & scard.XReducation)
             If Not scard.XGno Is Nothing Then If scard.XGno <> "" Then PrintLine(fno, "X-GNO:" & scard.XGno)
             If Not scard.Geo Is Nothing Then If scard.Geo <> "" Then PrintLine(fno, "GEO:" & scard.Geo)
@@ -574,7 +574,7 @@ Partial Public Class vce
             If Not scard.BirthDay Is Nothing Then PrintLine(fno, "BDAY:" & scard.BirthDay)
             If Not scard.XConstellation Is Nothing Then PrintLine(fno, "X-CONSTELLATION:" & scard.XConstellation)
             If Not scard.XBloodtype Is Nothing Then PrintLine(fno, "X-BLOODTYPE:" & scard.XBloodtype)
-            If Not scard.XHobby Is Nothing Then PrintLine(fno, "X-HOBBY;CHARSET=SHIFT_JIS;ENCODING=QUOTED-PRINTABLE:" & SJIS2QP(scard.XHobby))
+            If Not scard.XHobby Is Nothing Then PrintLine(fno, "X-HOBBY;CHARSET=SHIFT_JIS;ENCODING=QUOTED-PRINTABLE:" & SJIS2QP(Replace(scard.XHobby, "\N", vbCrLf, , , CompareMethod.Text)))
             If Not scard.Address Is Nothing Then
                 Dim Adrs As strAdr
                 For Each Adrs In scard.Address
@@ -586,7 +586,7 @@ Partial Public Class vce
                 Next
             End If
             If Not scard.URL Is Nothing Then PrintLine(fno, "URL:" & scard.URL)
-            If Not scard.Note Is Nothing Then PrintLine(fno, "NOTE;CHARSET=SHIFT_JIS;ENCODING=QUOTED-PRINTABLE:" & SJIS2QP(scard.Note))
+            If Not scard.Note Is Nothing Then PrintLine(fno, "NOTE;CHARSET=SHIFT_JIS;ENCODING=QUOTED-PRINTABLE:" & SJIS2QP(Replace(scard.Note, "\N", vbCrLf, , , CompareMethod.Text)))
             ' The group name is sent as X-GN in 2.1, where the 3.0 save uses CATEGORIES.
             If Not scard.Categories Is Nothing Then PrintLine(fno, "X-GN;CHARSET=SHIFT_JIS:" & scard.Categories)
             If Not scard.Geo Is Nothing Then PrintLine(fno, "GEO:" & scard.Geo)

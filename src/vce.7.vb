@@ -63,6 +63,9 @@ Partial Public Class vce
 
     Private Sub mnuMemRenum_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuMemRenum.Click
         vcds = MemRenum(vcds)
+        ' The slot table is rebuilt from the new numbers, so a card added next gets a free one.
+        ReducationCheck(vcds)
+        EditFlag = True
         ' The list is cleared so ChangeDispMode rebuilds it from the renumbered data.
         ListView1.Items.Clear()
         ChangeDispMode()

@@ -49,7 +49,6 @@ Partial Public Class vce
             ' Every block below skips unmapped fields and rows too short to reach the mapped
             ' column, so short rows never throw.
             Dim cvz() As Integer = conv.indexs
-            ReDim GroupName(19)
             Dim x As Integer = 0
             ' Once the mapping is accepted, ercd stays 0 even when a bad row later makes the
             ' function return Nothing. Callers must test the result for Nothing rather than rely
@@ -74,9 +73,9 @@ Partial Public Class vce
                     ' Trim(Chr(&H22)) only removes quotes at the very ends.
                     reducation = valv(cvz(0)).Trim(Chr(&H22)).Trim()
                     Try
-                        ' CInt rejects non-numeric memory numbers, and the checked number marks
-                        ' the slot. The stored XReducation is the trimmed text, not the converted
-                        ' number. One bad row aborts the whole import.
+                        ' CInt rejects non-numeric memory numbers. The stored XReducation is the
+                        ' trimmed text, not the converted number; ReducationCheck marks the slots.
+                        ' One bad row aborts the whole import.
                         indx = CInt(reducation)
                     Catch ex As Exception
                         MsgBox(reducation & vbCrLf & "レコード" & cnt & _
@@ -87,7 +86,6 @@ Partial Public Class vce
                         Return Nothing
                     End Try
                     tmpvCard.XReducation = reducation
-                    mems(indx) = True
                 End If
 
                 If (cvz(1) > -1) AndAlso (cvz(1) <= valv.Length - 1) Then
@@ -390,7 +388,7 @@ Partial Public Class vce
 
             For Each vc As strvCard In vcs
                 If vc.XGno <> "" Then
-                    If GroupName(CInt(vc.XGno)) <> "" Then
+                    If GroupName(CInt(vc.XGno)) <> "" AndAlso GroupName(CInt(vc.XGno)) <> vc.Categories Then
                         grpchg = True
                     End If
                     GroupName(CInt(vc.XGno)) = vc.Categories
@@ -454,12 +452,13 @@ Partial Public Class vce
             ' import fails. For example, C:\data\a.csv stores C:\data.
             config.Item("Path") = Path.GetDirectoryName(OpenFileDialog1.FileName)
             fnm = OpenFileDialog1.FileName
-            vcds = ReadvCSV(OpenFileDialog1.FileName, ercd)
-            ' On failure the remaining steps are skipped, so the menus, toolbar and list keep
-            ' their previous state.
-            If vcds Is Nothing Then
+            Dim readvcds As ArrayList = ReadvCSV(OpenFileDialog1.FileName, ercd)
+            ' On failure the remaining steps are skipped, so the cards, menus, toolbar and list
+            ' keep their previous state.
+            If readvcds Is Nothing Then
                 Exit Sub
             End If
+            vcds = readvcds
             mnuSave.Enabled = True
             mnuExport.Enabled = True
             mnuNamedSave.Enabled = True

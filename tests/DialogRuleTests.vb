@@ -68,31 +68,102 @@ Public Class DialogRuleTests
                                  d.cmdMAPIN.PerformClick()
                                  got.AddRange({d.txtHOKUI.Text, d.txtTOUKEI.Text, d.lblMAP.Text})
                                  d.cmdMAPIN.PerformClick()
+                                 got.Add(d.txtHOKUI.Text)
                                  d.cmdCANCEL.PerformClick()
                              End Sub)
+            ' Whole seconds get hundredths of 0.
             Expect(Of SetPosition)(Sub(p)
-                                       p.txtPosition.Text = "北緯35度40分12.5秒 東経139度45分30.25秒"
+                                       p.txtPosition.Text = "北緯35度40分12秒 東経139度45分30.25秒"
                                        p.cmdOK.PerformClick()
                                    End Sub)
             Expect(Of SetPosition)(Sub(p)
                                        p.rbWGS84.Checked = True
-                                       p.txtPosition.Text = "N34°41′5.1″ E135°30′0.2″"
+                                       p.txtPosition.Text = "N34°41′5.1″ E135°30′0″"
                                        p.cmdOK.PerformClick()
                                    End Sub)
-            ' A text in neither format is refused and the dialog stays open.
+            ' A text in neither format is refused and the dialog stays open for another try.
             Expect(Of SetPosition)(Sub(p)
                                        p.txtPosition.Text = "35.1, 139.2"
                                        p.cmdOK.PerformClick()
-                                       got.Add(p.Visible.ToString())
-                                       p.cmdCANCEL.PerformClick()
+                                       Dim later As New Timer With {.Interval = 500}
+                                       AddHandler later.Tick, Sub()
+                                                                  later.Stop()
+                                                                  got.Add(p.Visible.ToString())
+                                                                  p.txtPosition.Text = "N1°2′3″ E4°5′6″"
+                                                                  p.cmdOK.PerformClick()
+                                                              End Sub
+                                       later.Start()
                                    End Sub)
             ExpectMsgBox(DialogResult.OK, shown)
             ExpectMsgBox(DialogResult.Yes)
             f.mnuAdd.PerformClick()
             Done()
-            Assert.Equal({"35.40.12.5", "139.45.30.25", "測地系 : Tokyo97(旧日本測地系)",
-                          "34.41.5.1", "135.30.0.2", "測地系 : WGS84(世界測地系)", "True"}, got)
+            Assert.Equal({"35.40.12.0", "139.45.30.25", "測地系 : Tokyo97(旧日本測地系)",
+                          "34.41.5.1", "135.30.0.0", "測地系 : WGS84(世界測地系)", "True", "1.2.3.0"}, got)
             Assert.Equal({"フォーマットが違います"}, shown)
+        Finally
+            f.Dispose()
+        End Try
+    End Sub
+
+    <Fact>
+    Sub ABirthdayIsStoredSoItReadsBack()
+        Dim f As vce = OpenMain(AuFile(NewFolder()))
+        Try
+            SelectRows(f, "2")
+            Expect(Of Form2)(Sub(d)
+                                 d.txtBYEAR.Text = "1990"
+                                 d.txtBMONTH.Text = "7"
+                                 d.txtBDAY.Text = "23"
+                                 d.cmdOK.PerformClick()
+                             End Sub)
+            f.cmnuEdit.PerformClick()
+            Dim shown As String = Nothing
+            SelectRows(f, "2")
+            Expect(Of Form2)(Sub(d)
+                                 shown = d.txtBYEAR.Text & "/" & d.txtBMONTH.Text & "/" & d.txtBDAY.Text
+                                 d.cmdCANCEL.PerformClick()
+                             End Sub)
+            f.cmnuEdit.PerformClick()
+            Done()
+            Assert.Equal("1990/07/23", shown)
+        Finally
+            f.Dispose()
+        End Try
+    End Sub
+
+    <Fact>
+    Sub AMemoTypedOverTwoLinesIsJoinedWithEscapedBreaks()
+        Dim f As vce = OpenMain(AuFile(NewFolder()))
+        Try
+            SelectRows(f, "2")
+            ' A Return typed into the box gives LF alone under Mono.
+            Expect(Of Form2)(Sub(d)
+                                 d.txtMEMO.Text = "first line" & vbLf & "second line"
+                                 d.cmdOK.PerformClick()
+                             End Sub)
+            f.cmnuEdit.PerformClick()
+            Done()
+            Assert.Equal("first line\Nsecond line", vcds.Cast(Of strvCard).Single(Function(c) c.XReducation = "2").Note)
+        Finally
+            f.Dispose()
+        End Try
+    End Sub
+
+    <Fact>
+    Sub AnAddressWithoutTypeOpensInTheDialog()
+        Dim f As vce = OpenMain(WriteFile(NewFolder(), "adr.vcf", "BEGIN:VCARD", "VERSION:3.0", "N:上田", "SORT-STRING:ｳｴﾀﾞ",
+                                          "ADR:;東京都港区;;;;;", "X-REDUCTION:4", "END:VCARD"))
+        Try
+            SelectRows(f, "4")
+            Dim shown As String = Nothing
+            Expect(Of Form2)(Sub(d)
+                                 shown = d.txtADDRESS.Text & "|" & d.combADRTYPE.SelectedIndex
+                                 d.cmdCANCEL.PerformClick()
+                             End Sub)
+            f.cmnuEdit.PerformClick()
+            Done()
+            Assert.Equal("東京都港区|0", shown)
         Finally
             f.Dispose()
         End Try

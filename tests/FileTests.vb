@@ -56,6 +56,30 @@ Public Class FileTests
     End Sub
 
     <Fact>
+    Sub ANoteOverTwoLinesKeepsItsLinesAcrossFormats()
+        Dim dir As String = NewFolder()
+        ' NOTE "メモ", a line break and "です" in Shift_JIS quoted-printable.
+        Dim file As String = WriteFile(dir, "docomo.vcf", "BEGIN:VCARD", "VERSION:2.1", "N;CHARSET=SHIFT_JIS:佐藤",
+            "SOUND;X-IRMC-N;CHARSET=SHIFT_JIS:ｻﾄｳ", "NOTE;CHARSET=SHIFT_JIS;ENCODING=QUOTED-PRINTABLE:=83=81=83=82=0D=0A=82=C5=82=B7",
+            "X-NO:3", "END:VCARD")
+        Dim f As vce = OpenMain(file)
+        Try
+            f.mnuSave.PerformClick()
+            Assert.Contains("NOTE:メモ\Nです", IO.File.ReadAllLines(file))
+            ExpectFile(file)
+            f.MenuItem2.PerformClick()
+            Assert.Equal("メモ\Nです", CType(vcds(0), strvCard).Note)
+            Dim export As String = Path.Combine(dir, "v21.vcf")
+            ExpectFile(export)
+            f.mnuVer21.PerformClick()
+            Done()
+            Assert.Contains("NOTE;CHARSET=SHIFT_JIS;ENCODING=QUOTED-PRINTABLE:=83=81=83=82=0D=0A=82=C5=82=B7", IO.File.ReadAllLines(export))
+        Finally
+            f.Dispose()
+        End Try
+    End Sub
+
+    <Fact>
     Sub CsvExportWritesTheFieldsAndExcelKeepsLeadingZeros()
         Dim dir As String = NewFolder()
         Dim f As vce = OpenMain(AuFile(dir))
@@ -102,14 +126,13 @@ Public Class FileTests
             ExpectFile(csv)
             Expect(Of frmCSVHeaderConv)(Sub(c) c.cmdOK.PerformClick())
             ExpectMsgBox(DialogResult.Yes, shown)
-            ExpectMsgBox(DialogResult.OK, shown)
             f.mnuCSVIn.PerformClick()
+            ' Two cards of group 1 named 友人 alike raise no warning of two names.
             Done()
             f.mnuMEMNumber.PerformClick()
             Assert.Equal(opened, Rows(f))
             ' The export leaves BDAY empty, which the import asks about once.
             Assert.StartsWith("レコード1のBDAYデータが正しくありません。", shown(0))
-            Assert.StartsWith("同一グループ番号に複数のグループ名", shown(1))
             Dim cs As New clsConfig("Open.CSV")
             Assert.Equal(dir, cs("Path"))
         Finally
@@ -122,13 +145,16 @@ Public Class FileTests
         Dim dir As String = NewFolder()
         Dim f As vce = StartMain()
         Try
-            ExpectFile(WriteFile(dir, "quoted.csv", "X-REDUCATION,N,SORT-STRING", """12"",上田,ｳｴﾀﾞ"))
+            Dim shown As New List(Of String)
+            ExpectFile(WriteFile(dir, "quoted.csv", "X-REDUCATION,N,SORT-STRING", """12"",上田,ｳｴﾀﾞ", "600,青木,ｱｵｷ"))
             Expect(Of frmCSVHeaderConv)(Sub(c) c.cmdOK.PerformClick())
+            ExpectMsgBox(DialogResult.OK, shown)
             f.mnuCSVIn.PerformClick()
             Done()
-            Assert.Equal({"12|0|上田|ｳｴﾀﾞ||"}, Rows(f))
+            Assert.Equal({"0|0|青木|ｱｵｷ||", "12|0|上田|ｳｴﾀﾞ||"}, Rows(f))
+            Assert.Equal("青木" & vbCrLf & "のメモリ番号が500を越えていますので、再設定します。", shown(0))
 
-            Dim shown As New List(Of String)
+            shown.Clear()
             ExpectMsgBox(DialogResult.Yes, shown)
             ExpectFile(WriteFile(dir, "letters.csv", "X-REDUCATION,N,SORT-STRING", "abc,上田,ｳｴﾀﾞ"))
             Expect(Of frmCSVHeaderConv)(Sub(c) c.cmdOK.PerformClick())
@@ -137,7 +163,9 @@ Public Class FileTests
             Done()
             Assert.Equal("編集中のデータを破棄してもいいですか？", shown(0))
             Assert.Contains("X-REDUCATIO(メモリ番号)が数値ではありません", shown(1))
-            Assert.Null(vcds)
+            ' The cards read before stay, and so does the list.
+            Assert.Equal(2, vcds.Count)
+            Assert.Equal({"0|0|青木|ｱｵｷ||", "12|0|上田|ｳｴﾀﾞ||"}, Rows(f))
         Finally
             f.Dispose()
         End Try

@@ -201,6 +201,19 @@ Module Helpers
     End Function
 
     ''' <summary>
+    ''' Five cards numbered 2, 3, 5, 7 and 9 in groups 0, 1, 1, 2 and 0: group order and number
+    ''' order differ.
+    ''' </summary>
+    Function NumberFile(ByVal folder As String) As String
+        Dim lines As New List(Of String)
+        Dim groups As String() = {"0", "1", "", "1", "", "2", "", "0"}
+        For Each n As Integer In {2, 3, 5, 7, 9}
+            lines.AddRange({"BEGIN:VCARD", "VERSION:3.0", "N:n" & n, "SORT-STRING:ｱ", "X-REDUCTION:" & n, "X-GNO:" & groups(n - 2), "END:VCARD"})
+        Next
+        Return WriteFile(folder, "numbers.vcf", lines.ToArray())
+    End Function
+
+    ''' <summary>
     ''' One card with every field the record dialog shows, a 2x3 picture among them.
     ''' </summary>
     Function FullCard(ByVal folder As String) As String

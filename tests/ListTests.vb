@@ -18,15 +18,31 @@ Public Class ListTests
     End Sub
 
     <Fact>
-    Sub RenumberNumbersEachGroupInARun()
-        Dim f As vce = OpenMain(AuFile(NewFolder()))
+    Sub RenumberClosesTheGapsInNumberOrderAndCountsAsAnEdit()
+        Dim f As vce = OpenMain(NumberFile(NewFolder()))
         Try
             f.mnuMemRenum.PerformClick()
-            ' Group 0 first, then group 1 by its old numbers 5 and 7.
-            Assert.Equal({"0|0|阿部花子", "1|1|山田太郎", "2|1|石井一郎"},
-                         vcds.Cast(Of strvCard).Select(Function(c) c.XReducation & "|" & c.XGno & "|" & c.Name).ToArray())
-            Assert.Equal({"0|0|阿部花子|ｱﾍﾞﾊﾅｺ|0312345678|", "2|1-友人|石井一郎|ｲｼｲｲﾁﾛｳ||"}, Rows(f))
+            Assert.Equal({"0|n2", "1|n3", "2|n5", "3|n7", "4|n9"},
+                         vcds.Cast(Of strvCard).Select(Function(c) c.XReducation & "|" & c.Name).ToArray())
+            Assert.Equal("0|0|n2|ｱ||", Rows(f)(0))
+            ' 終了 asks before the renumbering is dropped.
+            Dim shown As New List(Of String)
+            ExpectMsgBox(DialogResult.No, shown)
+            f.MenuItem6.PerformClick()
+            ' A card added next is offered the first number no card holds.
+            Dim offered As Object = Nothing
+            Expect(Of Form2)(Sub(d)
+                                 d.txtFURIKANA.Text = "ｳｴﾀﾞ"
+                                 d.cmdOK.PerformClick()
+                             End Sub)
+            Expect(Of setMem)(Sub(m)
+                                  offered = m.cmbNumber.SelectedItem
+                                  m.cmdOK.PerformClick()
+                              End Sub)
+            f.mnuAdd.PerformClick()
             Done()
+            Assert.Equal(5, offered)
+            Assert.Equal({"編集中のデータを破棄してもいいですか？"}, shown)
         Finally
             f.Dispose()
         End Try

@@ -26,6 +26,18 @@ Public Class ViewTests
         End Try
     End Sub
 
+    <Fact>
+    Sub TheNumberListIsInNumberOrder()
+        Dim f As vce = OpenMain(NumberFile(NewFolder()))
+        Try
+            f.mnuMEMNumber.PerformClick()
+            Assert.Equal({"2|0|n2|ｱ||", "3|1|n3|ｱ||", "5|1|n5|ｱ||", "7|2|n7|ｱ||", "9|0|n9|ｱ||"}, Rows(f))
+            Done()
+        Finally
+            f.Dispose()
+        End Try
+    End Sub
+
     Private Function Card(ByVal reading As String, ByVal number As String, ByVal group As String) As strvCard
         Dim c As New strvCard
         c.SordString = reading
@@ -35,11 +47,11 @@ Public Class ViewTests
     End Function
 
     <Fact>
-    Sub TheComparersOrderByReadingOrGroupThenByNumber()
+    Sub TheComparersOrderByReadingOrNumber()
         Dim cards As New ArrayList From {Card("ｶ", "10", "2"), Card("ｱ", "3", "10"), Card("ｶ", "9", "2"), Card("ｶﾞ", "1", "0")}
         cards.Sort(New CompstrvCard)
         Assert.Equal({"3", "9", "10", "1"}, cards.Cast(Of strvCard).Select(Function(c) c.XReducation).ToArray())
         cards.Sort(New CompstrvCardGroup)
-        Assert.Equal({"1", "9", "10", "3"}, cards.Cast(Of strvCard).Select(Function(c) c.XReducation).ToArray())
+        Assert.Equal({"1", "3", "9", "10"}, cards.Cast(Of strvCard).Select(Function(c) c.XReducation).ToArray())
     End Sub
 End Class
