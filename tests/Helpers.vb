@@ -201,16 +201,23 @@ Module Helpers
     End Function
 
     ''' <summary>
+    ''' Cards named n and their number, all read ｱ, with the memory numbers given under tag
+    ''' (X-REDUCTION: or X-NO:) and the groups given.
+    ''' </summary>
+    Function NumberedFile(ByVal folder As String, ByVal tag As String, ByVal numbers As String(), ByVal groups As String()) As String
+        Dim lines As New List(Of String)
+        For i As Integer = 0 To numbers.Length - 1
+            lines.AddRange({"BEGIN:VCARD", "VERSION:3.0", "N:n" & numbers(i), "SORT-STRING:ｱ", tag & numbers(i), "X-GNO:" & groups(i), "END:VCARD"})
+        Next
+        Return WriteFile(folder, tag.Trim(":"c) & ".vcf", lines.ToArray())
+    End Function
+
+    ''' <summary>
     ''' Five cards numbered 2, 3, 5, 7 and 9 in groups 0, 1, 1, 2 and 0: group order and number
     ''' order differ.
     ''' </summary>
     Function NumberFile(ByVal folder As String) As String
-        Dim lines As New List(Of String)
-        Dim groups As String() = {"0", "1", "", "1", "", "2", "", "0"}
-        For Each n As Integer In {2, 3, 5, 7, 9}
-            lines.AddRange({"BEGIN:VCARD", "VERSION:3.0", "N:n" & n, "SORT-STRING:ｱ", "X-REDUCTION:" & n, "X-GNO:" & groups(n - 2), "END:VCARD"})
-        Next
-        Return WriteFile(folder, "numbers.vcf", lines.ToArray())
+        Return NumberedFile(folder, "X-REDUCTION:", {"2", "3", "5", "7", "9"}, {"0", "1", "1", "2", "0"})
     End Function
 
     ''' <summary>
