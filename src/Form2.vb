@@ -1277,10 +1277,10 @@ Public Class Form2
 
         '住所
         If Me.txtADDRESS.Text <> "" Then
-            ' The text goes into the second ADR field, followed by five empty fields; an
-            ' unspecified type is stored as "POSTAL".
+            ' The text goes into the second ADR field, its lines joined with "\N" like the memo,
+            ' followed by five empty fields; an unspecified type is stored as "POSTAL".
             ReDim vCard.Address(0)
-            vCard.Address(0).Item = ";" & Me.txtADDRESS.Text & ";;;;;"
+            vCard.Address(0).Item = ";" & Join(Split(Replace(CStr(Me.txtADDRESS.Text), vbCrLf, vbLf).Trim(CChar(Chr(10))), vbLf), "\N") & ";;;;;"
             ReDim vCard.Address(0).Types(0)
             Select Case Me.combADRTYPE.SelectedIndex
                 Case 0  '指定なし

@@ -339,7 +339,7 @@ Partial Public Class vce
                     If Not Adrs.Types Is Nothing Then
                         csb.Append(";TYPE=" & Join(Adrs.Types, ","))
                     End If
-                    csb.Append(":" & Adrs.Item)
+                    csb.Append(":" & Replace(Adrs.Item, vbCrLf, "\N"))
                     PrintLine(fno, csb.ToString)
                 Next
             End If
@@ -581,7 +581,7 @@ Partial Public Class vce
                     Dim csb As New StringBuilder
                     csb.Append("ADR")
                     If Not Adrs.Types Is Nothing Then csb.Append(";" & Join(Adrs.Types, ";"))
-                    csb.Append(";CHARSET=SHIFT_JIS;ENCODING=QUOTED-PRINTABLE:" & SJIS2QP(Adrs.Item))
+                    csb.Append(";CHARSET=SHIFT_JIS;ENCODING=QUOTED-PRINTABLE:" & SJIS2QP(Replace(Adrs.Item, "\N", vbCrLf, , , CompareMethod.Text)))
                     PrintLine(fno, csb.ToString)
                 Next
             End If

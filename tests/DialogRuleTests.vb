@@ -133,18 +133,21 @@ Public Class DialogRuleTests
     End Sub
 
     <Fact>
-    Sub AMemoTypedOverTwoLinesIsJoinedWithEscapedBreaks()
+    Sub AMemoAndAnAddressTypedOverLinesAreJoinedWithEscapedBreaks()
         Dim f As vce = OpenMain(AuFile(NewFolder()))
         Try
             SelectRows(f, "2")
             ' A Return typed into the box gives LF alone under Mono.
             Expect(Of Form2)(Sub(d)
                                  d.txtMEMO.Text = "first line" & vbLf & "second line"
+                                 d.txtADDRESS.Text = "東京都港区" & vbCrLf & "芝公園4-2" & vbLf & "2F"
                                  d.cmdOK.PerformClick()
                              End Sub)
             f.cmnuEdit.PerformClick()
             Done()
-            Assert.Equal("first line\Nsecond line", vcds.Cast(Of strvCard).Single(Function(c) c.XReducation = "2").Note)
+            Dim card As strvCard = vcds.Cast(Of strvCard).Single(Function(c) c.XReducation = "2")
+            Assert.Equal("first line\Nsecond line", card.Note)
+            Assert.Equal(";東京都港区\N芝公園4-2\N2F;;;;;", card.Address(0).Item)
         Finally
             f.Dispose()
         End Try

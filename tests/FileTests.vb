@@ -56,16 +56,19 @@ Public Class FileTests
     End Sub
 
     <Fact>
-    Sub ANoteOverTwoLinesKeepsItsLinesAcrossFormats()
+    Sub ANoteAndAnAddressOverTwoLinesKeepTheirLinesAcrossFormats()
         Dim dir As String = NewFolder()
-        ' NOTE "メモ", a line break and "です" in Shift_JIS quoted-printable.
+        ' NOTE "メモ", a line break and "です", and the street "港区", a line break and "芝公園", in
+        ' Shift_JIS quoted-printable.
         Dim file As String = WriteFile(dir, "docomo.vcf", "BEGIN:VCARD", "VERSION:2.1", "N;CHARSET=SHIFT_JIS:佐藤",
             "SOUND;X-IRMC-N;CHARSET=SHIFT_JIS:ｻﾄｳ", "NOTE;CHARSET=SHIFT_JIS;ENCODING=QUOTED-PRINTABLE:=83=81=83=82=0D=0A=82=C5=82=B7",
+            "ADR;HOME;CHARSET=SHIFT_JIS;ENCODING=QUOTED-PRINTABLE:;;=8D=60=8B=E6=0D=0A=8E=C5=8C=F6=89=80;;;105;",
             "X-NO:3", "END:VCARD")
         Dim f As vce = OpenMain(file)
         Try
             f.mnuSave.PerformClick()
             Assert.Contains("NOTE:メモ\Nです", IO.File.ReadAllLines(file))
+            Assert.Contains("ADR;TYPE=HOME:;105 港区\N芝公園", IO.File.ReadAllLines(file))
             ExpectFile(file)
             f.MenuItem2.PerformClick()
             Assert.Equal("メモ\Nです", CType(vcds(0), strvCard).Note)
@@ -74,6 +77,7 @@ Public Class FileTests
             f.mnuVer21.PerformClick()
             Done()
             Assert.Contains("NOTE;CHARSET=SHIFT_JIS;ENCODING=QUOTED-PRINTABLE:=83=81=83=82=0D=0A=82=C5=82=B7", IO.File.ReadAllLines(export))
+            Assert.Contains("ADR;HOME;CHARSET=SHIFT_JIS;ENCODING=QUOTED-PRINTABLE:;105 =8D`=8B=E6=0D=0A=8E=C5=8C=F6=89=80", IO.File.ReadAllLines(export))
         Finally
             f.Dispose()
         End Try
