@@ -1280,7 +1280,7 @@ Public Class Form2
             ' The text goes into the second ADR field, its lines joined with "\N" like the memo,
             ' followed by five empty fields; an unspecified type is stored as "POSTAL".
             ReDim vCard.Address(0)
-            vCard.Address(0).Item = ";" & Join(Split(Replace(CStr(Me.txtADDRESS.Text), vbCrLf, vbLf).Trim(CChar(Chr(10))), vbLf), "\N") & ";;;;;"
+            vCard.Address(0).Item = ";" & EscapedLines(Me.txtADDRESS.Text) & ";;;;;"
             ReDim vCard.Address(0).Types(0)
             Select Case Me.combADRTYPE.SelectedIndex
                 Case 0  '指定なし
@@ -1298,18 +1298,13 @@ Public Class Form2
         End If
 
         'メモ
-        Dim s() As String
         If Me.txtMEMO.Text <> "" Then
-            ' A Return typed under Mono gives LF alone, so CR LF is made LF first. Lines are split
-            ' on LF, with the trailing break trimmed, and joined with "\N".
-            s = Split(Replace(CStr(Me.txtMEMO.Text), vbCrLf, vbLf).Trim(CChar(Chr(10))), vbLf)
-            vCard.Note = Join(s, "\N")
+            vCard.Note = EscapedLines(Me.txtMEMO.Text)
         End If
 
         'XHobby        'My追加
         If Me.txtHOBBY.Text <> "" Then
-            s = Split(Replace(CStr(Me.txtHOBBY.Text), vbCrLf, vbLf).Trim(CChar(Chr(10))), vbLf)
-            vCard.XHobby = Join(s, "\N")
+            vCard.XHobby = EscapedLines(Me.txtHOBBY.Text)
         End If
 
         '誕生日
@@ -1424,6 +1419,15 @@ Public Class Form2
         Me.DialogResult = Windows.Forms.DialogResult.OK
         Me.Close()
     End Sub
+
+    ''' <summary>
+    ''' The lines of a multi-line box as one vCard value. A Return typed under Mono gives LF
+    ''' alone, so CR LF is made LF first. Lines are split on LF, with the trailing break trimmed,
+    ''' and joined with "\N".
+    ''' </summary>
+    Private Function EscapedLines(ByVal text As String) As String
+        Return Join(Split(Replace(text, vbCrLf, vbLf).Trim(CChar(Chr(10))), vbLf), "\N")
+    End Function
 
     ''' <summary>
     ''' The image is released only when the form really closes; a cancelled close keeps it on

@@ -55,9 +55,7 @@ Partial Public Class SetPosition
             Min = txtPosition.Text.Substring(degIndex, minIndex - degIndex - 1)
             secIndex = txtPosition.Text.IndexOf("秒", minIndex) + 1
             Sec = txtPosition.Text.Substring(minIndex, secIndex - minIndex - 1)
-            ' Result has the form "35.40.12.0" with the unit markers removed: whole seconds get
-            ' ".0" hundredths, as TextMap2Zahyou and GEO need four parts.
-            Me.nPosition = Deg & "." & Min & "." & Sec & IIf(Sec.Contains("."), "", ".0")
+            Me.nPosition = PositionText(Deg, Min, Sec)
 
             openBracketIndex = txtPosition.Text.IndexOf("東経") + 2
             degIndex = txtPosition.Text.IndexOf("度", openBracketIndex) + 1
@@ -66,7 +64,7 @@ Partial Public Class SetPosition
             Min = txtPosition.Text.Substring(degIndex, minIndex - degIndex - 1)
             secIndex = txtPosition.Text.IndexOf("秒", minIndex) + 1
             Sec = txtPosition.Text.Substring(minIndex, secIndex - minIndex - 1)
-            Me.ePosition = Deg & "." & Min & "." & Sec & IIf(Sec.Contains("."), "", ".0")
+            Me.ePosition = PositionText(Deg, Min, Sec)
         ElseIf txtPosition.Text.IndexOf("E") > -1 Then
             degIndex = txtPosition.Text.IndexOf("E") + 1
             minIndex = txtPosition.Text.IndexOf("°", degIndex) + 1
@@ -75,7 +73,7 @@ Partial Public Class SetPosition
             Min = txtPosition.Text.Substring(minIndex, secIndex - minIndex - 1)
             Dim malformedCharacterIndex As Integer = txtPosition.Text.IndexOf("″", secIndex) + 1
             Sec = txtPosition.Text.Substring(secIndex, malformedCharacterIndex - secIndex - 1)
-            Me.ePosition = Deg & "." & Min & "." & Sec & IIf(Sec.Contains("."), "", ".0")
+            Me.ePosition = PositionText(Deg, Min, Sec)
 
             degIndex = txtPosition.Text.IndexOf("N") + 1
             minIndex = txtPosition.Text.IndexOf("°", degIndex) + 1
@@ -84,7 +82,7 @@ Partial Public Class SetPosition
             Min = txtPosition.Text.Substring(minIndex, secIndex - minIndex - 1)
             malformedCharacterIndex = txtPosition.Text.IndexOf("″", secIndex) + 1
             Sec = txtPosition.Text.Substring(secIndex, malformedCharacterIndex - secIndex - 1)
-            Me.nPosition = Deg & "." & Min & "." & Sec & IIf(Sec.Contains("."), "", ".0")
+            Me.nPosition = PositionText(Deg, Min, Sec)
         Else
             MsgBox("フォーマットが違います")
             ' cmdOK carries no DialogResult, so the dialog stays open after a rejected format.
@@ -94,6 +92,14 @@ Partial Public Class SetPosition
         Me.DialogResult = DialogResult.OK
 
     End Sub
+
+    ''' <summary>
+    ''' Result has the form "35.40.12.0" with the unit markers removed: whole seconds get ".0"
+    ''' hundredths, as TextMap2Zahyou and GEO need four parts.
+    ''' </summary>
+    Private Shared Function PositionText(ByVal Deg As String, ByVal Min As String, ByVal Sec As String) As String
+        Return Deg & "." & Min & "." & Sec & IIf(Sec.Contains("."), "", ".0")
+    End Function
 
     Private Sub txtPosition_TextChanged( _
     ByVal sender As System.Object, _
