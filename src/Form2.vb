@@ -673,9 +673,11 @@ Public Class Form2
     End Sub
 
     Private Sub txtHOKUI_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles txtHOKUI.TextChanged
-        ' Map display becomes available once both coordinates are present.
+        ' Map display is available while both coordinates are present.
         If Me.txtHOKUI.Text <> "" And Me.txtTOUKEI.Text <> "" Then
             Me.cmdMAPDISP.Enabled = True
+        Else
+            Me.cmdMAPDISP.Enabled = False
         End If
         Me.ChangeFlag = True
         Me.cmdOK.Enabled = True
@@ -684,6 +686,8 @@ Public Class Form2
     Private Sub txtTOUKEI_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles txtTOUKEI.TextChanged
         If Me.txtHOKUI.Text <> "" And Me.txtTOUKEI.Text <> "" Then
             Me.cmdMAPDISP.Enabled = True
+        Else
+            Me.cmdMAPDISP.Enabled = False
         End If
         Me.ChangeFlag = True
         Me.cmdOK.Enabled = True
@@ -758,7 +762,7 @@ Public Class Form2
 
                     PrintLine(fp, sb.ToString)
                 End If
-                PrintLine(fp, "str=""" & vcd.Name & """")
+                PrintLine(fp, "str=""" & Me.txtName.Text & """")
 
                 PrintLine(fp, "point" & vbTab & "oid=""1"";")
                 PrintLine(fp, "mapserver end;")
@@ -1374,7 +1378,8 @@ Public Class Form2
 
         '------------------------------------------
         'リビジョン作成
-        Dim s1 As String = CStr(Now)
+        ' REV is written in UTC, as its "Z" says.
+        Dim s1 As String = CStr(Now.ToUniversalTime)
         Dim s3() As String = s1.Split(CChar(" "))
         Dim s4() As String
         vCard.Rev = s1.Substring(0, 4) & s1.Substring(5, 2) & s1.Substring(8, 2) & "T"

@@ -84,8 +84,8 @@ Module Module2
         ReDim strZahyouWork.N(3)
 
         ' Splits decimal degrees back into four parts: Int keeps the whole part and the remainder
-        ' is scaled to the next unit. The last part is truncated here, whereas ConvTW rounds it
-        ' with CInt.
+        ' is scaled to the next unit. The last part is truncated, here and in ConvTW, so it stays
+        ' below 100.
         strZahyouWork.N(0) = Int(TokyoN)
         TokyoN = (TokyoN - strZahyouWork.N(0)) * 60
         strZahyouWork.N(1) = Int(TokyoN)
@@ -139,7 +139,7 @@ Module Module2
         WgsN = (WgsN - strZahyouWork.N(1)) * 60
         strZahyouWork.N(2) = Int(WgsN)
         WgsN = (WgsN - strZahyouWork.N(2)) * 100
-        strZahyouWork.N(3) = CInt(WgsN)
+        strZahyouWork.N(3) = Int(WgsN)
 
         strZahyouWork.E(0) = Int(WgsE)
         WgsE = (WgsE - strZahyouWork.E(0)) * 60
@@ -147,7 +147,7 @@ Module Module2
         WgsE = (WgsE - strZahyouWork.E(1)) * 60
         strZahyouWork.E(2) = Int(WgsE)
         WgsE = (WgsE - strZahyouWork.E(2)) * 100
-        strZahyouWork.E(3) = CInt(WgsE)
+        strZahyouWork.E(3) = Int(WgsE)
 
         strZahyouWork.hokui = strZahyouWork.N(0).ToString + "." + strZahyouWork.N(1).ToString + "." + strZahyouWork.N(2).ToString + "." + strZahyouWork.N(3).ToString
         strZahyouWork.toukei = strZahyouWork.E(0).ToString + "." + strZahyouWork.E(1).ToString + "." + strZahyouWork.E(2).ToString + "." + strZahyouWork.E(3).ToString

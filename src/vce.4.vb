@@ -569,8 +569,10 @@ Partial Public Class vce
         Dim tmps As String = QP2SJIS(str1(UBound(str1)))
         Dim ste() As String = tmps.Split(";"c)
         ' With no ';' in the value the entry is still appended, but Item stays Nothing. The list
-        ' views compare that equal to "" and show a blank address.
+        ' views compare that equal to "" and show a blank address. A shorter value is padded with
+        ' empty fields up to the postal code.
         If ste.Length > 1 Then
+            If ste.Length < 6 Then ReDim Preserve ste(5)
             Dim adr As String = ste(5)
             ' In vCard ADR order, index 5 is the postal code and index 2 the street. The leading
             ' ';' makes this text field 1, which is the field the list views show. Example:

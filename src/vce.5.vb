@@ -19,198 +19,202 @@ Partial Public Class vce
 
         fno = FreeFile()
         subAllDisable()
-        FileOpen(fno, fname, OpenMode.Input, OpenAccess.Read)
-        ' Group names are reset for each file read.
-        ReDim GroupName(19)
-        Dim chkFlag As Integer = 0
+        Try
+            FileOpen(fno, fname, OpenMode.Input, OpenAccess.Read)
+            ' Group names are reset for each file read.
+            ReDim GroupName(19)
+            Dim chkFlag As Integer = 0
 
-        'ercd = 0 : OK
-        '     = 1 : BEGION(err)
-        '     = 2 : END(err)
-        ercd = 0
-        Dim rt As New ArrayList
-        While Not EOF(fno)
-            sfile = LineInput(fno)
+            'ercd = 0 : OK
+            '     = 1 : BEGION(err)
+            '     = 2 : END(err)
+            ercd = 0
+            Dim rt As New ArrayList
+            While Not EOF(fno)
+                sfile = LineInput(fno)
 R100:
-            ' Splitting on both ';' and ':' puts the property name in sarr(0). sarr(1) is then
-            ' either the first parameter or the value.
-            sarr = sfile.Split(enmv)
-            If sarr Is Nothing Then GoTo R150
+                ' Splitting on both ';' and ':' puts the property name in sarr(0). sarr(1) is then
+                ' either the first parameter or the value.
+                sarr = sfile.Split(enmv)
+                If sarr Is Nothing Then GoTo R150
 
-            Select Case sarr(0).ToUpper
-                Case "BEGIN"
-                    ' A second BEGIN before END stops the read with ercd = 1, and an END without
-                    ' BEGIN stops it with ercd = 2. Both exits still close the file and number the
-                    ' cards read so far.
-                    If chkFlag <> 0 Then
-                        ercd = 1
-                        GoTo R200
-                    End If
-                    chkFlag = 1
-                    wk = New strvCard
-                    wk.Begin = sarr(1)
-
-                Case "END"
-                    If chkFlag <> 1 Then
-                        ercd = 2
-                        GoTo R200
-                    End If
-                    If wk.xGno <> "" Then
-                        groupNo = CInt(wk.xGno)
-                        ' GroupName holds 0–19, so X-GNO must be in that range. A card without
-                        ' X-GNO is put in group 0.
-                        GroupName(groupNo) = wk.Categories
-                    Else
-                        wk.xGno = "0"
-                        GroupName(0) = ""
-                    End If
-                    chkFlag = 0
-                    rt.Add(wk)
-
-                Case "VERSION"
-                    wk.Version = sarr(1)
-                Case "PRODID"
-                    wk.ProductId = sarr(1)
-                Case "N"
-                    ' "N:" has no parameters, so the value is sarr(1). With one parameter
-                    ' ("N;x:value") it is sarr(2), and it also fills FullName.
-                    If CStr(sfile(1)) = ":" Then
-                        wk.Name = sarr(1)
-                    Else
-                        wk.Name = sarr(2)
-                        wk.FullName = sarr(2)
-                    End If
-                Case "FN"
-                    wk.FullName = sarr(1)
-                Case "SORT-STRING"
-                    wk.SordString = sarr(1)
-                Case "NICKNAME"
-                    wk.NickName = sarr(1)
-                Case "ORG"
-                    ReDim wk.Org(1)
-                    wk.Org(0) = sarr(1)
-                    wk.Org(1) = sarr(2)
-                Case "TITLE"
-                    wk.Title = sarr(1)
-                Case "TEL"
-                    subReadVCard(wk.Tel, sfile, wk.Version)
-                Case "ADR"
-                    subReadVCard(wk.Address, sfile, wk.Version)
-
-                Case "EMAIL"
-                    subReadVCard(wk.eMails, sfile, wk.Version)
-                Case "URL"
-                    wk.URL = fncNote(sfile)
-                Case "ROLE"
-                    wk.Role = sarr(1)
-                Case "BDAY"
-                    wk.BirthDay = sarr(1)
-                Case "NOTE"
-                    ' Version 2.1 values are passed through QP2SJIS, and other versions are kept
-                    ' as read.
-                    If wk.Version = "2.1" Then
-                        wk.Note = QP2SJIS(fncNote(sfile))
-                    Else
-                        wk.Note = fncNote(sfile)
-                    End If
-                Case "REV"
-                    wk.Rev = sarr(1)
-                Case "X-REDUCTION"
-                    wk.xReducation = sarr(1)
-                Case "X-HOBBY"
-                    If wk.Version = "2.1" Then
-                        wk.xHobby = QP2SJIS(fncNote(sfile))
-                    Else
-                        wk.xHobby = fncNote(sfile)
-                    End If
-                Case "X-GNO"
-                    wk.xGno = sarr(1)
-                Case "X-GN"
-                    If sarr.Length > 2 Then wk.Categories = sarr(2)
-
-                Case "X-CONSTELLATION"
-                    wk.xConstellation = sarr(1)
-                Case "X-BLOODTYPE"
-                    wk.xBloodtype = sarr(1)
-                Case "CLASS"
-                    wk.vcClass = sarr(1)
-                Case "X-CLASS"
-                    wk.vcClass = sarr(1)
-                Case "GEO"
-                    wk.Geo = sarr(1)
-
-                Case "CATEGORIES"
-                    wk.Categories = sarr(1)
-                Case "SOUND"
-                    Dim strcol() As String
-                    Dim lbl() As String
-                    ' Parameters after SOUND go into Sound, and the first value field becomes
-                    ' SordString. Example: "SOUND;A;B:x;y" gives Sound = {A, B} and SordString =
-                    ' "x". This replaces any earlier SORT-STRING.
-                    strcol = sfile.Split(New Char() {CChar(":")})
-                    lbl = strcol(0).Split(New Char() {CChar(";")})
-                    If lbl.Length > 1 Then
-                        ReDim wk.Sound(lbl.Length - 2)
-                        For i = 1 To lbl.Length - 1
-                            wk.Sound(i - 1) = lbl(i)
-                        Next
-                    End If
-                    cols = strcol(1).Split(New Char() {CChar(";")})
-                    wk.SordString = cols(0)
-                Case "PHOTO"
-                    Dim photoWk As New Text.StringBuilder
-                    Dim xx() As String
-                    Dim fstFlg As Boolean = False
-
-                    wk.Photo = sfile
-                    xx = sfile.Split(New Char() {CChar(":")})
-                    If xx.Length > 1 Then
-                        photoWk.Append(xx(1))
-                    End If
-                    While Not EOF(fno)
-                        Dim addPhotoData As String
-                        addPhotoData = LineInput(fno)
-                        ' Blank lines inside the photo data are skipped. Lines starting with a
-                        ' space continue the folded value.
-                        If CStr(addPhotoData) = "" Then
-                        ElseIf CStr(addPhotoData(0)) = " " Then
-                            ' The first continuation line is appended straight after the value
-                            ' from the PHOTO line. Later ones are joined with CrLf and keep their
-                            ' leading space.
-                            If fstFlg Then
-                                photoWk.Append(vbCrLf)
-                            Else
-                                fstFlg = True
-                            End If
-                            photoWk.Append(addPhotoData)
-                        Else
-                            wk.PhotoData = photoWk.ToString
-                            sfile = addPhotoData
-                            ' The line that ended the photo block is a property line of its own.
-                            ' It is parsed again without reading another line, so it is not lost.
-                            GoTo R100
+                Select Case sarr(0).ToUpper
+                    Case "BEGIN"
+                        ' A second BEGIN before END stops the read with ercd = 1, and an END without
+                        ' BEGIN stops it with ercd = 2. Both exits still close the file and number the
+                        ' cards read so far.
+                        If chkFlag <> 0 Then
+                            ercd = 1
+                            GoTo R200
                         End If
-                    End While
-                    wk.PhotoData = photoWk.ToString
-                Case Else
-                    ' Unrecognised lines are kept verbatim, in file order.
-                    Dim r As Integer = 0
-                    If wk.Others Is Nothing Then
-                        ReDim wk.Others(r)
-                    Else
-                        r = wk.Others.Length
-                        ReDim Preserve wk.Others(r)
-                    End If
-                    wk.Others(r) = sfile
-            End Select
+                        chkFlag = 1
+                        wk = New strvCard
+                        wk.Begin = sarr(1)
+
+                    Case "END"
+                        If chkFlag <> 1 Then
+                            ercd = 2
+                            GoTo R200
+                        End If
+                        If wk.xGno <> "" Then
+                            groupNo = CInt(wk.xGno)
+                            ' GroupName holds 0–19, so X-GNO must be in that range. A card without
+                            ' X-GNO is put in group 0.
+                            GroupName(groupNo) = wk.Categories
+                        Else
+                            wk.xGno = "0"
+                            GroupName(0) = ""
+                        End If
+                        chkFlag = 0
+                        rt.Add(wk)
+
+                    Case "VERSION"
+                        wk.Version = sarr(1)
+                    Case "PRODID"
+                        wk.ProductId = sarr(1)
+                    Case "N"
+                        ' "N:" has no parameters, so the value is sarr(1). With one parameter
+                        ' ("N;x:value") it is sarr(2), and it also fills FullName.
+                        If CStr(sfile(1)) = ":" Then
+                            wk.Name = sarr(1)
+                        Else
+                            wk.Name = sarr(2)
+                            wk.FullName = sarr(2)
+                        End If
+                    Case "FN"
+                        wk.FullName = sarr(1)
+                    Case "SORT-STRING"
+                        wk.SordString = sarr(1)
+                    Case "NICKNAME"
+                        wk.NickName = sarr(1)
+                    Case "ORG"
+                        ReDim wk.Org(1)
+                        wk.Org(0) = sarr(1)
+                        If sarr.Length > 2 Then wk.Org(1) = sarr(2)
+                    Case "TITLE"
+                        wk.Title = sarr(1)
+                    Case "TEL"
+                        subReadVCard(wk.Tel, sfile, wk.Version)
+                    Case "ADR"
+                        subReadVCard(wk.Address, sfile, wk.Version)
+
+                    Case "EMAIL"
+                        subReadVCard(wk.eMails, sfile, wk.Version)
+                    Case "URL"
+                        wk.URL = fncNote(sfile)
+                    Case "ROLE"
+                        wk.Role = sarr(1)
+                    Case "BDAY"
+                        wk.BirthDay = sarr(1)
+                    Case "NOTE"
+                        ' Version 2.1 values are passed through QP2SJIS, and other versions are kept
+                        ' as read.
+                        If wk.Version = "2.1" Then
+                            wk.Note = QP2SJIS(fncNote(sfile))
+                        Else
+                            wk.Note = fncNote(sfile)
+                        End If
+                    Case "REV"
+                        wk.Rev = sarr(1)
+                    Case "X-REDUCTION"
+                        wk.xReducation = sarr(1)
+                    Case "X-HOBBY"
+                        If wk.Version = "2.1" Then
+                            wk.xHobby = QP2SJIS(fncNote(sfile))
+                        Else
+                            wk.xHobby = fncNote(sfile)
+                        End If
+                    Case "X-GNO"
+                        wk.xGno = sarr(1)
+                    Case "X-GN"
+                        If sarr.Length > 2 Then wk.Categories = sarr(2)
+
+                    Case "X-CONSTELLATION"
+                        wk.xConstellation = sarr(1)
+                    Case "X-BLOODTYPE"
+                        wk.xBloodtype = sarr(1)
+                    Case "CLASS"
+                        wk.vcClass = sarr(1)
+                    Case "X-CLASS"
+                        wk.vcClass = sarr(1)
+                    Case "GEO"
+                        wk.Geo = sarr(1)
+
+                    Case "CATEGORIES"
+                        wk.Categories = sarr(1)
+                    Case "SOUND"
+                        Dim strcol() As String
+                        Dim lbl() As String
+                        ' Parameters after SOUND go into Sound, and the first value field becomes
+                        ' SordString. Example: "SOUND;A;B:x;y" gives Sound = {A, B} and SordString =
+                        ' "x". This replaces any earlier SORT-STRING.
+                        strcol = sfile.Split(New Char() {CChar(":")})
+                        lbl = strcol(0).Split(New Char() {CChar(";")})
+                        If lbl.Length > 1 Then
+                            ReDim wk.Sound(lbl.Length - 2)
+                            For i = 1 To lbl.Length - 1
+                                wk.Sound(i - 1) = lbl(i)
+                            Next
+                        End If
+                        cols = strcol(1).Split(New Char() {CChar(";")})
+                        wk.SordString = cols(0)
+                    Case "PHOTO"
+                        Dim photoWk As New Text.StringBuilder
+                        Dim xx() As String
+                        Dim fstFlg As Boolean = False
+
+                        wk.Photo = sfile
+                        xx = sfile.Split(New Char() {CChar(":")})
+                        If xx.Length > 1 Then
+                            photoWk.Append(xx(1))
+                        End If
+                        While Not EOF(fno)
+                            Dim addPhotoData As String
+                            addPhotoData = LineInput(fno)
+                            ' Blank lines inside the photo data are skipped. Lines starting with a
+                            ' space continue the folded value.
+                            If CStr(addPhotoData) = "" Then
+                            ElseIf CStr(addPhotoData(0)) = " " Then
+                                ' The first continuation line is appended straight after the value
+                                ' from the PHOTO line. Later ones are joined with CrLf and keep their
+                                ' leading space.
+                                If fstFlg Then
+                                    photoWk.Append(vbCrLf)
+                                Else
+                                    fstFlg = True
+                                End If
+                                photoWk.Append(addPhotoData)
+                            Else
+                                wk.PhotoData = photoWk.ToString
+                                sfile = addPhotoData
+                                ' The line that ended the photo block is a property line of its own.
+                                ' It is parsed again without reading another line, so it is not lost.
+                                GoTo R100
+                            End If
+                        End While
+                        wk.PhotoData = photoWk.ToString
+                    Case Else
+                        ' Unrecognised lines are kept verbatim, in file order.
+                        Dim r As Integer = 0
+                        If wk.Others Is Nothing Then
+                            ReDim wk.Others(r)
+                        Else
+                            r = wk.Others.Length
+                            ReDim Preserve wk.Others(r)
+                        End If
+                        wk.Others(r) = sfile
+                End Select
 R150:
-        End While
+            End While
 R200:
-        Dim fn() As Integer = {fno}
-        FileClose(fn)
-        rt = ReducationCheck(rt)
-        subAllRestore()
-        Return rt
+            rt = ReducationCheck(rt)
+            Return rt
+        Finally
+            ' An exception while reading still closes the file and gives the window back.
+            Dim fn() As Integer = {fno}
+            FileClose(fn)
+            subAllRestore()
+        End Try
     End Function
 
     ''' <summary>
@@ -229,194 +233,198 @@ R200:
 
         fno = FreeFile()
         subAllDisable()
-        FileOpen(fno, fname, OpenMode.Input, OpenAccess.Read)
-        ReDim GroupName(19)
-        Dim chkFlag As Integer = 0
+        Try
+            FileOpen(fno, fname, OpenMode.Input, OpenAccess.Read)
+            ReDim GroupName(19)
+            Dim chkFlag As Integer = 0
 
-        'ercd = 0 : OK
-        '     = 1 : BEGION(err)
-        '     = 2 : END(err)
-        ercd = 0
-        Dim rt As New ArrayList
-        While Not EOF(fno)
-            sfile = LineInput(fno)
+            'ercd = 0 : OK
+            '     = 1 : BEGION(err)
+            '     = 2 : END(err)
+            ercd = 0
+            Dim rt As New ArrayList
+            While Not EOF(fno)
+                sfile = LineInput(fno)
 R100:
-            sarr = sfile.Split(enmv)
-            If sarr Is Nothing Then GoTo R150
+                sarr = sfile.Split(enmv)
+                If sarr Is Nothing Then GoTo R150
 
-            Select Case sarr(0).ToUpper
-                Case "BEGIN"
-                    If chkFlag <> 0 Then
-                        ercd = 1
-                        GoTo R200
-                    End If
-                    chkFlag = 1
-                    wk = New strvCard
-                    wk.Begin = sarr(1)
-
-                Case "END"
-                    If chkFlag <> 1 Then
-                        ercd = 2
-                        GoTo R200
-                    End If
-                    If wk.xGno <> "" Then
-                        groupNo = CInt(wk.xGno)
-                        GroupName(groupNo) = wk.Categories
-                    Else
-                        wk.xGno = "0"
-                        GroupName(0) = ""
-                    End If
-                    chkFlag = 0
-                    rt.Add(wk)
-
-                Case "VERSION"
-                    wk.Version = sarr(1)
-                Case "PRODID"
-                    wk.ProductId = sarr(1)
-                Case "N"
-                    If CStr(sfile(1)) = ":" Then
-                        wk.Name = sarr(1)
-                    Else
-                        wk.Name = sarr(2)
-                        wk.FullName = sarr(2)
-                    End If
-                Case "FN"
-                    wk.FullName = sarr(1)
-                Case "SORT-STRING"
-                    wk.SordString = sarr(1)
-                Case "NICKNAME"
-                    wk.NickName = sarr(1)
-                Case "ORG"
-                    ReDim wk.Org(1)
-                    wk.Org(0) = sarr(1)
-                    wk.Org(1) = sarr(2)
-                Case "TITLE"
-                    wk.Title = sarr(1)
-                Case "TEL"
-                    subReadVCard(wk.Tel, sfile, wk.Version)
-                Case "ADR"
-                    subReadVCardD(wk.Address, sfile, wk.Version)
-
-                Case "EMAIL"
-                    subReadVCard(wk.eMails, sfile, wk.Version)
-
-                Case "URL"
-                    wk.URL = fncNote(sfile)
-                Case "ROLE"
-                    wk.Role = sarr(1)
-                Case "BDAY"
-                    wk.BirthDay = sarr(1)
-                Case "NOTE"
-                    If wk.Version = "2.1" Then
-                        ' Version 2.1 quoted-printable notes end a line with "=" when the value
-                        ' goes on. The "=" is dropped and the next line is joined, until a line
-                        ' without it. Example: "…:AB=" then "CD" gives "…:ABCD".
-                        If CStr(sfile.Substring(sfile.Length - 1)) = "=" Then
-                            sfile = sfile.Substring(0, sfile.Length - 1)
-                            While Not EOF(fno)
-                                Dim sPhoneData As String
-                                sPhoneData = LineInput(fno)
-                                If CStr(sPhoneData.Substring(sPhoneData.Length - 1)) = "=" Then
-                                    sPhoneData = sPhoneData.Substring(0, sPhoneData.Length - 1)
-                                    sfile = CStr(sfile & sPhoneData)
-                                Else
-                                    sfile = CStr(sfile & sPhoneData)
-                                    Exit While
-                                End If
-                            End While
+                Select Case sarr(0).ToUpper
+                    Case "BEGIN"
+                        If chkFlag <> 0 Then
+                            ercd = 1
+                            GoTo R200
                         End If
-                        wk.Note = QP2SJIS(fncNote(sfile))
-                    Else
-                        wk.Note = fncNote(sfile)
-                    End If
-                Case "REV"
-                    wk.Rev = sarr(1)
-                Case "X-NO"
-                    ' An empty X-NO is read as slot 0.
-                    If sarr(1) = "" Then sarr(1) = "0"
-                    wk.xReducation = sarr(1)
-                Case "X-HOBBY"
-                    If wk.Version = "2.1" Then
-                        wk.xHobby = QP2SJIS(fncNote(sfile))
-                    Else
-                        wk.xHobby = fncNote(sfile)
-                    End If
-                Case "X-GNO"
-                    wk.xGno = sarr(1)
-                Case "X-GN"
-                    If sarr.Length > 2 Then wk.Categories = sarr(2)
+                        chkFlag = 1
+                        wk = New strvCard
+                        wk.Begin = sarr(1)
 
-                Case "X-CONSTELLATION"
-                    wk.xConstellation = sarr(1)
-                Case "X-BLOODTYPE"
-                    wk.xBloodtype = sarr(1)
-                Case "CLASS"
-                    wk.vcClass = sarr(1)
-                Case "X-CLASS"
-                    wk.vcClass = sarr(1)
-                Case "GEO"
-                    wk.Geo = sarr(1)
-                Case "CATEGORIES"
-                    wk.Categories = sarr(1)
-                Case "SOUND"
-                    Dim strcol() As String
-                    Dim lbl() As String
-                    strcol = sfile.Split(New Char() {CChar(":")})
-                    lbl = strcol(0).Split(New Char() {CChar(";")})
-                    If lbl.Length > 1 Then
-                        ReDim wk.Sound(lbl.Length - 2)
-                        For i = 1 To lbl.Length - 1
-                            wk.Sound(i - 1) = lbl(i)
-                        Next
-                    End If
-                    cols = strcol(1).Split(New Char() {CChar(";")})
-                    wk.SordString = cols(0)
-                Case "PHOTO"
-                    Dim photoWk As New Text.StringBuilder
-                    Dim xx() As String
-                    Dim fstFlg As Boolean = False
-
-                    wk.Photo = sfile
-                    xx = sfile.Split(New Char() {CChar(":")})
-                    If xx.Length > 1 Then
-                        photoWk.Append(xx(1))
-                    End If
-                    While Not EOF(fno)
-                        Dim addPhotoData As String
-                        addPhotoData = LineInput(fno)
-                        If CStr(addPhotoData) = "" Then
-                        ElseIf CStr(addPhotoData(0)) = " " Then
-                            If fstFlg Then
-                                photoWk.Append(vbCrLf)
-                            Else
-                                fstFlg = True
-                            End If
-                            photoWk.Append(addPhotoData)
+                    Case "END"
+                        If chkFlag <> 1 Then
+                            ercd = 2
+                            GoTo R200
+                        End If
+                        If wk.xGno <> "" Then
+                            groupNo = CInt(wk.xGno)
+                            GroupName(groupNo) = wk.Categories
                         Else
-                            wk.PhotoData = photoWk.ToString
-                            sfile = addPhotoData
-                            GoTo R100
+                            wk.xGno = "0"
+                            GroupName(0) = ""
                         End If
-                    End While
-                    wk.PhotoData = photoWk.ToString
-                Case Else
-                    Dim r As Integer = 0
-                    If wk.Others Is Nothing Then
-                        ReDim wk.Others(r)
-                    Else
-                        r = wk.Others.Length
-                        ReDim Preserve wk.Others(r)
-                    End If
-                    wk.Others(r) = sfile
-            End Select
+                        chkFlag = 0
+                        rt.Add(wk)
+
+                    Case "VERSION"
+                        wk.Version = sarr(1)
+                    Case "PRODID"
+                        wk.ProductId = sarr(1)
+                    Case "N"
+                        If CStr(sfile(1)) = ":" Then
+                            wk.Name = sarr(1)
+                        Else
+                            wk.Name = sarr(2)
+                            wk.FullName = sarr(2)
+                        End If
+                    Case "FN"
+                        wk.FullName = sarr(1)
+                    Case "SORT-STRING"
+                        wk.SordString = sarr(1)
+                    Case "NICKNAME"
+                        wk.NickName = sarr(1)
+                    Case "ORG"
+                        ReDim wk.Org(1)
+                        wk.Org(0) = sarr(1)
+                        If sarr.Length > 2 Then wk.Org(1) = sarr(2)
+                    Case "TITLE"
+                        wk.Title = sarr(1)
+                    Case "TEL"
+                        subReadVCard(wk.Tel, sfile, wk.Version)
+                    Case "ADR"
+                        subReadVCardD(wk.Address, sfile, wk.Version)
+
+                    Case "EMAIL"
+                        subReadVCard(wk.eMails, sfile, wk.Version)
+
+                    Case "URL"
+                        wk.URL = fncNote(sfile)
+                    Case "ROLE"
+                        wk.Role = sarr(1)
+                    Case "BDAY"
+                        wk.BirthDay = sarr(1)
+                    Case "NOTE"
+                        If wk.Version = "2.1" Then
+                            ' Version 2.1 quoted-printable notes end a line with "=" when the value
+                            ' goes on. The "=" is dropped and the next line is joined, until a line
+                            ' without it. Example: "…:AB=" then "CD" gives "…:ABCD".
+                            If CStr(sfile.Substring(sfile.Length - 1)) = "=" Then
+                                sfile = sfile.Substring(0, sfile.Length - 1)
+                                While Not EOF(fno)
+                                    Dim sPhoneData As String
+                                    sPhoneData = LineInput(fno)
+                                    If sPhoneData <> "" AndAlso CStr(sPhoneData.Substring(sPhoneData.Length - 1)) = "=" Then
+                                        sPhoneData = sPhoneData.Substring(0, sPhoneData.Length - 1)
+                                        sfile = CStr(sfile & sPhoneData)
+                                    Else
+                                        sfile = CStr(sfile & sPhoneData)
+                                        Exit While
+                                    End If
+                                End While
+                            End If
+                            wk.Note = QP2SJIS(fncNote(sfile))
+                        Else
+                            wk.Note = fncNote(sfile)
+                        End If
+                    Case "REV"
+                        wk.Rev = sarr(1)
+                    Case "X-NO"
+                        ' An empty X-NO is read as slot 0.
+                        If sarr(1) = "" Then sarr(1) = "0"
+                        wk.xReducation = sarr(1)
+                    Case "X-HOBBY"
+                        If wk.Version = "2.1" Then
+                            wk.xHobby = QP2SJIS(fncNote(sfile))
+                        Else
+                            wk.xHobby = fncNote(sfile)
+                        End If
+                    Case "X-GNO"
+                        wk.xGno = sarr(1)
+                    Case "X-GN"
+                        If sarr.Length > 2 Then wk.Categories = sarr(2)
+
+                    Case "X-CONSTELLATION"
+                        wk.xConstellation = sarr(1)
+                    Case "X-BLOODTYPE"
+                        wk.xBloodtype = sarr(1)
+                    Case "CLASS"
+                        wk.vcClass = sarr(1)
+                    Case "X-CLASS"
+                        wk.vcClass = sarr(1)
+                    Case "GEO"
+                        wk.Geo = sarr(1)
+                    Case "CATEGORIES"
+                        wk.Categories = sarr(1)
+                    Case "SOUND"
+                        Dim strcol() As String
+                        Dim lbl() As String
+                        strcol = sfile.Split(New Char() {CChar(":")})
+                        lbl = strcol(0).Split(New Char() {CChar(";")})
+                        If lbl.Length > 1 Then
+                            ReDim wk.Sound(lbl.Length - 2)
+                            For i = 1 To lbl.Length - 1
+                                wk.Sound(i - 1) = lbl(i)
+                            Next
+                        End If
+                        cols = strcol(1).Split(New Char() {CChar(";")})
+                        wk.SordString = cols(0)
+                    Case "PHOTO"
+                        Dim photoWk As New Text.StringBuilder
+                        Dim xx() As String
+                        Dim fstFlg As Boolean = False
+
+                        wk.Photo = sfile
+                        xx = sfile.Split(New Char() {CChar(":")})
+                        If xx.Length > 1 Then
+                            photoWk.Append(xx(1))
+                        End If
+                        While Not EOF(fno)
+                            Dim addPhotoData As String
+                            addPhotoData = LineInput(fno)
+                            If CStr(addPhotoData) = "" Then
+                            ElseIf CStr(addPhotoData(0)) = " " Then
+                                If fstFlg Then
+                                    photoWk.Append(vbCrLf)
+                                Else
+                                    fstFlg = True
+                                End If
+                                photoWk.Append(addPhotoData)
+                            Else
+                                wk.PhotoData = photoWk.ToString
+                                sfile = addPhotoData
+                                GoTo R100
+                            End If
+                        End While
+                        wk.PhotoData = photoWk.ToString
+                    Case Else
+                        Dim r As Integer = 0
+                        If wk.Others Is Nothing Then
+                            ReDim wk.Others(r)
+                        Else
+                            r = wk.Others.Length
+                            ReDim Preserve wk.Others(r)
+                        End If
+                        wk.Others(r) = sfile
+                End Select
 R150:
-        End While
+            End While
 R200:
-        Dim fn() As Integer = {fno}
-        FileClose(fn)
-        rt = ReducationCheck(rt)
-        subAllRestore()
-        Return rt
+            rt = ReducationCheck(rt)
+            Return rt
+        Finally
+            ' An exception while reading still closes the file and gives the window back.
+            Dim fn() As Integer = {fno}
+            FileClose(fn)
+            subAllRestore()
+        End Try
     End Function
 
     ''' <summary>
@@ -546,6 +554,8 @@ lbl_continue:
                     ModelInfo = Models.au
                     Vcds = ReadvCard(Me.OpenFileDialog1.FileName, ercd)
             End Select
+            ' A misplaced BEGIN or END ends the read; the cards read before it are listed.
+            If ercd <> 0 Then MsgBox("BEGINとENDの対応が正しくありません。" & vbCrLf & "その前までのデータを読み込みました。")
             'Enable MenuItems
             Me.mnuSave.Enabled = True
             Me.mnuExport.Enabled = True

@@ -112,14 +112,14 @@ Partial Public Class vce
         '地図の一時ファイル名を作る
         Dim fcname As String
         ' GetTempFileName creates an empty .tmp file. MapTmpFile is that name with the text after
-        ' the last dot changed to "mps", so tmp1A.tmp becomes tmp1A.mps. The .mps file is deleted
-        ' on close.
+        ' the last dot changed to "mps", so tmp1A.tmp becomes tmp1A.mps, and the file is renamed
+        ' to it. The .mps file is deleted on close.
         fcname = System.IO.Path.GetTempFileName()
         hmss = fcname.Split(".")
         hmss(hmss.Length - 1) = "mps"
         MapTmpFile = Join(hmss, ".")
         Try
-            System.IO.Path.ChangeExtension(fcname, ".mps")
+            System.IO.File.Move(fcname, MapTmpFile)
         Catch ex As Exception
             System.IO.File.Delete(fcname)
         End Try
@@ -535,7 +535,12 @@ Partial Public Class vce
         vcds.Sort(New CompstrvCardGroup)
 
         fno = FreeFile()
-        FileOpen(fno, fname, OpenMode.Output, OpenAccess.Write)
+        Try
+            FileOpen(fno, fname, OpenMode.Output, OpenAccess.Write)
+        Catch ex As Exception
+            MsgBox(ex.Message & vbCrLf & fname & "に書けません")
+            Exit Sub
+        End Try
 
         Dim scard As strvCard
         For Each scard In vcds

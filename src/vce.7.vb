@@ -126,6 +126,15 @@ Partial Public Class vce
         Return s.Replace("\crlf", ControlChars.CrLf)
     End Function
 
+    ''' <summary>
+    ''' A value holding a comma is put in double quotes, its own quotes doubled, so it stays one
+    ''' column. Other values are written as they are.
+    ''' </summary>
+    Private Function CSVText(ByVal s As String) As String
+        If s Is Nothing OrElse s.IndexOf(","c) < 0 Then Return s
+        Return """" & s.Replace("""", """""") & """"
+    End Function
+
     Private Sub subCSVSave(ByVal csvfname As String, ByVal ef As String)
 
         Dim fnum As Integer
@@ -166,25 +175,25 @@ Partial Public Class vce
             Next cnt
 
             sline(0) = cl.XReducation
-            sline(1) = cl.Name
-            sline(2) = cl.FullName
-            sline(3) = cl.SordString
+            sline(1) = CSVText(cl.Name)
+            sline(2) = CSVText(cl.FullName)
+            sline(3) = CSVText(cl.SordString)
             If cl.Org IsNot Nothing Then
 
                 ' One organisation value fills only column 4. Two or more fill columns 4 and 5.
                 If cl.Org.Length < 2 Then
-                    sline(4) = cl.Org(0)
+                    sline(4) = CSVText(cl.Org(0))
                 Else
-                    sline(4) = cl.Org(0)
-                    sline(5) = cl.Org(1)
+                    sline(4) = CSVText(cl.Org(0))
+                    sline(5) = CSVText(cl.Org(1))
                 End If
             End If
-            sline(6) = cl.Title
+            sline(6) = CSVText(cl.Title)
             '電話
             If cl.Tel IsNot Nothing Then
 
 
-                ' Only counts 1 to 3 are written. Each case fills its columns from the first one
+                ' Only the first three are written. Each case fills its columns from the first one
                 ' up.
                 Select Case cl.Tel.Length
                     Case 0
@@ -208,7 +217,7 @@ Partial Public Class vce
                             sline(7) = "=" + sline(7)
                             sline(9) = "=" + sline(9)
                         End If
-                    Case 3
+                    Case Is >= 3
                         sline(7) = """" + cl.Tel(0).Item + """"
                         If cl.Tel(0).Types IsNot Nothing Then sline(8) = """" + Join(cl.Tel(0).Types, ";") + """"
                         sline(9) = """" + cl.Tel(1).Item + """"
@@ -233,19 +242,19 @@ Partial Public Class vce
                         ' Trim drops only leading and trailing semicolons: ";;Street;City;"
                         ' becomes "Street;City". ChangeCRLF then keeps a multi-line address on one
                         ' CSV row.
-                        If cl.Address(0).Item IsNot Nothing Then sline(13) = ChangeCRLF(cl.Address(0).Item.Trim(";"c))
+                        If cl.Address(0).Item IsNot Nothing Then sline(13) = CSVText(ChangeCRLF(cl.Address(0).Item.Trim(";"c)))
                         If cl.Address(0).Types IsNot Nothing Then sline(14) = """" + Join(cl.Address(0).Types, ";") + """"
                     Case 2
-                        If cl.Address(0).Item IsNot Nothing Then sline(13) = ChangeCRLF(cl.Address(0).Item.Trim(";"c))
+                        If cl.Address(0).Item IsNot Nothing Then sline(13) = CSVText(ChangeCRLF(cl.Address(0).Item.Trim(";"c)))
                         If cl.Address(0).Types IsNot Nothing Then sline(14) = """" + Join(cl.Address(0).Types, ";") + """"
-                        If cl.Address(1).Item IsNot Nothing Then sline(15) = ChangeCRLF(cl.Address(1).Item.Trim(";"c))
+                        If cl.Address(1).Item IsNot Nothing Then sline(15) = CSVText(ChangeCRLF(cl.Address(1).Item.Trim(";"c)))
                         If cl.Address(1).Types IsNot Nothing Then sline(16) = """" + Join(cl.Address(1).Types, ";") + """"
-                    Case 3
-                        If cl.Address(0).Item IsNot Nothing Then sline(13) = ChangeCRLF(cl.Address(0).Item.Trim(";"c))
+                    Case Is >= 3
+                        If cl.Address(0).Item IsNot Nothing Then sline(13) = CSVText(ChangeCRLF(cl.Address(0).Item.Trim(";"c)))
                         If cl.Address(0).Types IsNot Nothing Then sline(14) = """" + Join(cl.Address(0).Types, ";") + """"
-                        If cl.Address(1).Item IsNot Nothing Then sline(15) = ChangeCRLF(cl.Address(1).Item.Trim(";"c))
+                        If cl.Address(1).Item IsNot Nothing Then sline(15) = CSVText(ChangeCRLF(cl.Address(1).Item.Trim(";"c)))
                         If cl.Address(1).Types IsNot Nothing Then sline(16) = """" + Join(cl.Address(1).Types, ";") + """"
-                        If cl.Address(2).Item IsNot Nothing Then sline(17) = ChangeCRLF(cl.Address(2).Item.Trim(";"c))
+                        If cl.Address(2).Item IsNot Nothing Then sline(17) = CSVText(ChangeCRLF(cl.Address(2).Item.Trim(";"c)))
                         If cl.Address(2).Types IsNot Nothing Then sline(18) = """" + Join(cl.Address(2).Types, ";") + """"
                 End Select
             End If
@@ -257,36 +266,36 @@ Partial Public Class vce
                     Case 0
                         '0件
                     Case 1
-                        sline(19) = cl.eMails(0).Item
+                        sline(19) = CSVText(cl.eMails(0).Item)
                         If cl.eMails(0).Types IsNot Nothing Then sline(20) = """" + Join(cl.eMails(0).Types, ";") + """"
                     Case 2
-                        sline(19) = cl.eMails(0).Item
+                        sline(19) = CSVText(cl.eMails(0).Item)
                         If cl.eMails(0).Types IsNot Nothing Then sline(20) = """" + Join(cl.eMails(0).Types, ";") + """"
-                        sline(21) = cl.eMails(1).Item
+                        sline(21) = CSVText(cl.eMails(1).Item)
                         If cl.eMails(1).Types IsNot Nothing Then sline(22) = """" + Join(cl.eMails(1).Types, ";") + """"
-                    Case 3
-                        sline(19) = cl.eMails(0).Item
+                    Case Is >= 3
+                        sline(19) = CSVText(cl.eMails(0).Item)
                         If cl.eMails(0).Types IsNot Nothing Then sline(20) = """" + Join(cl.eMails(0).Types, ";") + """"
-                        sline(21) = cl.eMails(1).Item
+                        sline(21) = CSVText(cl.eMails(1).Item)
                         If cl.eMails(1).Types IsNot Nothing Then sline(22) = """" + Join(cl.eMails(1).Types, ";") + """"
-                        sline(23) = cl.eMails(2).Item
+                        sline(23) = CSVText(cl.eMails(2).Item)
                         If cl.eMails(2).Types IsNot Nothing Then sline(24) = """" + Join(cl.eMails(2).Types, ";") + """"
                 End Select
             End If
 
 
-            sline(25) = cl.URL
-            sline(26) = cl.Role
+            sline(25) = CSVText(cl.URL)
+            sline(26) = CSVText(cl.Role)
             sline(27) = cl.BirthDay
             sline(28) = cl.Rev
-            If cl.XHobby IsNot Nothing Then sline(29) = ChangeCRLF(cl.XHobby)
+            If cl.XHobby IsNot Nothing Then sline(29) = CSVText(ChangeCRLF(cl.XHobby))
             sline(30) = cl.XGno
             sline(31) = cl.XConstellation
             sline(32) = cl.XBloodtype
             sline(33) = cl.vcClass
             sline(34) = cl.Geo
-            sline(35) = cl.Categories
-            If cl.Note IsNot Nothing Then sline(36) = ChangeCRLF(cl.Note)
+            sline(35) = CSVText(cl.Categories)
+            If cl.Note IsNot Nothing Then sline(36) = CSVText(ChangeCRLF(cl.Note))
             PrintLine(fnum, Join(sline, ","))
         Next cl
 

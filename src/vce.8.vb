@@ -35,6 +35,7 @@ Partial Public Class vce
 
         Catch ex As Exception
             MsgBox("このファイルはvce用のCSVではありません")
+            FileClose(csvfn)
             subAllRestore()
             ercd = 1
             Return Nothing
@@ -331,11 +332,12 @@ Partial Public Class vce
 
                     Try
                         ' As with memory numbers, the conversion only validates, and XGno keeps
-                        ' the text.
+                        ' the text. The number must also index GroupName, 0 to 19.
                         Dim tmpI As Integer = CInt(tmpGNO)
+                        If tmpI < 0 OrElse tmpI > 19 Then Throw New OverflowException()
                     Catch ex As Exception
                         MsgBox(tmpGNO & vbCrLf & "レコード" & cnt & _
-                            "のX-GNO(グループ番号)が数値ではありません。" & _
+                            "のX-GNO(グループ番号)が0から19の数値ではありません。" & _
                             "CSVファイルを調べてください。")
                         FileClose(csvfn)
                         subAllRestore()

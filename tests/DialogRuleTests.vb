@@ -81,10 +81,13 @@ Public Class DialogRuleTests
                                        p.txtPosition.Text = "N34°41′5.1″ E135°30′0″"
                                        p.cmdOK.PerformClick()
                                    End Sub)
-            ' A text in neither format is refused and the dialog stays open for another try.
+            ' A text in neither format, without its latitude or with a marker missing, is refused
+            ' and the dialog stays open for another try.
             Expect(Of SetPosition)(Sub(p)
-                                       p.txtPosition.Text = "35.1, 139.2"
-                                       p.cmdOK.PerformClick()
+                                       For Each wrong As String In {"35.1, 139.2", "E139°45′30″", "東経139度45分30秒", "N35°40′12″ E139°45′30"}
+                                           p.txtPosition.Text = wrong
+                                           p.cmdOK.PerformClick()
+                                       Next
                                        Dim later As New Timer With {.Interval = 500}
                                        AddHandler later.Tick, Sub()
                                                                   later.Stop()
@@ -94,13 +97,15 @@ Public Class DialogRuleTests
                                                               End Sub
                                        later.Start()
                                    End Sub)
-            ExpectMsgBox(DialogResult.OK, shown)
+            For i As Integer = 1 To 4
+                ExpectMsgBox(DialogResult.OK, shown)
+            Next
             ExpectMsgBox(DialogResult.Yes)
             f.mnuAdd.PerformClick()
             Done()
             Assert.Equal({"35.40.12.0", "139.45.30.25", "測地系 : Tokyo97(旧日本測地系)",
                           "34.41.5.1", "135.30.0.0", "測地系 : WGS84(世界測地系)", "True", "1.2.3.0"}, got)
-            Assert.Equal({"フォーマットが違います"}, shown)
+            Assert.Equal(Enumerable.Repeat("フォーマットが違います", 4), shown)
         Finally
             f.Dispose()
         End Try

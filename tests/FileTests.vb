@@ -110,6 +110,23 @@ Public Class FileTests
     End Sub
 
     <Fact>
+    Sub CsvExportWritesTheFirstThreeOfManyAndQuotesTextWithCommas()
+        Dim dir As String = NewFolder()
+        Dim f As vce = OpenMain(WriteFile(dir, "many.vcf", "BEGIN:VCARD", "VERSION:3.0", "N:山田, 太郎;;;;", "SORT-STRING:ﾔﾏﾀﾞ",
+            "TEL;TYPE=CELL:0901", "TEL;TYPE=HOME:0902", "TEL;TYPE=WORK:0903", "TEL;TYPE=CELL:0904",
+            "EMAIL:a@x.jp", "EMAIL:b@x.jp", "EMAIL:c@x.jp", "EMAIL:d@x.jp", "NOTE:say ""hi"", then go", "X-REDUCTION:1", "END:VCARD"))
+        Try
+            ExpectFile(Path.Combine(dir, "many.csv"))
+            f.mnuCSVOut.PerformClick()
+            Done()
+            Assert.Equal("1,""山田, 太郎"",,ﾔﾏﾀﾞ,,,,""0901"",""CELL"",""0902"",""HOME"",""0903"",""WORK"",,,,,,,a@x.jp,,b@x.jp,,c@x.jp,,,,,,,0,,,,,,""say """"hi"""", then go""",
+                         IO.File.ReadAllLines(Path.Combine(dir, "many.csv"))(1))
+        Finally
+            f.Dispose()
+        End Try
+    End Sub
+
+    <Fact>
     Sub CsvImportReadsBackTheExport()
         Dim dir As String = NewFolder()
         Dim csv As String = Path.Combine(dir, "cards.csv")
@@ -170,6 +187,17 @@ Public Class FileTests
             ' The cards read before stay, and so does the list.
             Assert.Equal(2, vcds.Count)
             Assert.Equal({"0|0|青木|ｱｵｷ||", "12|0|上田|ｳｴﾀﾞ||"}, Rows(f))
+
+            ' A group number outside 0 to 19 is refused the same way.
+            shown.Clear()
+            ExpectFile(WriteFile(dir, "group.csv", "X-REDUCATION,N,SORT-STRING,X-GNO", "1,上田,ｳｴﾀﾞ,25"))
+            Expect(Of frmCSVHeaderConv)(Sub(c) c.cmdOK.PerformClick())
+            ExpectMsgBox(DialogResult.OK, shown)
+            f.mnuCSVIn.PerformClick()
+            Done()
+            Assert.Contains("X-GNO(グループ番号)が0から19の数値ではありません", shown(0))
+            Assert.Equal({"0|0|青木|ｱｵｷ||", "12|0|上田|ｳｴﾀﾞ||"}, Rows(f))
+            Assert.True(f.mnuFile.Enabled)
         Finally
             f.Dispose()
         End Try

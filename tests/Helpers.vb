@@ -188,11 +188,11 @@ Module Helpers
     End Function
 
     ''' <summary>
-    ''' A small au file: three cards in two groups.
+    ''' A small au file: three cards in two groups; the first has an ORG of one part.
     ''' </summary>
     Function AuFile(ByVal folder As String) As String
         Return WriteFile(folder, "au.vcf",
-            "BEGIN:VCARD", "VERSION:3.0", "N:山田太郎;;;;", "SORT-STRING:ﾔﾏﾀﾞﾀﾛｳ", "TEL;TYPE=CELL:09011112222",
+            "BEGIN:VCARD", "VERSION:3.0", "N:山田太郎;;;;", "SORT-STRING:ﾔﾏﾀﾞﾀﾛｳ", "ORG:山田商店", "TEL;TYPE=CELL:09011112222",
             "ADR;TYPE=HOME:;東京都千代田区;;;;;", "X-REDUCTION:5", "X-GNO:1", "CATEGORIES:友人", "END:VCARD",
             "BEGIN:VCARD", "VERSION:3.0", "N:阿部花子;;;;", "SORT-STRING:ｱﾍﾞﾊﾅｺ", "TEL;TYPE=HOME:0312345678",
             "X-REDUCTION:2", "X-GNO:0", "END:VCARD",
