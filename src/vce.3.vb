@@ -544,9 +544,8 @@ Partial Public Class vce
     ''' match, the selection stays as it is.
     ''' </summary>
     Friend Sub ChangeDispMode(ByVal vcd As strvCard)
-        ' Buttons(9) and Buttons(7) are the group and kana toggles by position, so reordering the
-        ' toolbar breaks this. Group wins if both are pushed.
-        If (ToolBar1.Buttons(9).Pushed = True) Then
+        ' Group wins if both the group and the kana toggle are pushed.
+        If (ToolBar1.Buttons(frmMainButtons.GROUP).Pushed = True) Then
             ChangeDispMode(eDispMode.GROUP)
             Dim xno As Integer = CType(vcd.XGno, Integer)
             Dim i As Integer
@@ -558,7 +557,7 @@ Partial Public Class vce
                     Exit For
                 End If
             Next
-        ElseIf (ToolBar1.Buttons(7).Pushed = True) Then
+        ElseIf (ToolBar1.Buttons(frmMainButtons.KANA).Pushed = True) Then
             ChangeDispMode(eDispMode.KANA)
             Dim sTMP As String = vcd.SordString
             Dim s As String = TopCharConv(sTMP)
@@ -589,9 +588,9 @@ Partial Public Class vce
     ''' Number order is the fallback when neither toggle is pushed.
     ''' </summary>
     Friend Sub ChangeDispMode()
-        If ToolBar1.Buttons(9).Pushed Then
+        If ToolBar1.Buttons(frmMainButtons.GROUP).Pushed Then
             ChangeDispMode(eDispMode.GROUP)
-        ElseIf ToolBar1.Buttons(7).Pushed Then
+        ElseIf ToolBar1.Buttons(frmMainButtons.KANA).Pushed Then
             ChangeDispMode(eDispMode.KANA)
         Else
             ChangeDispMode(eDispMode.NUMBER)

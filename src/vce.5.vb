@@ -564,17 +564,17 @@ lbl_continue:
             'Clear ListView
             Me.ListView1.Items.Clear()
             'Enable ToolBar
-            Me.ToolBar1.Buttons.Item(1).Enabled = True
-            ' Button 7 is the kana mode button. It is shown pushed and disabled because kana is
-            ' the mode being set, and 8 and 9 are left free to switch.
-            Me.ToolBar1.Buttons.Item(4).Enabled = False
-            Me.ToolBar1.Buttons.Item(8).Pushed = False
-            Me.ToolBar1.Buttons.Item(9).Pushed = False
-            Me.ToolBar1.Buttons.Item(7).Pushed = True
+            Me.ToolBar1.Buttons.Item(frmMainButtons.Save).Enabled = True
+            ' The kana button is shown pushed and disabled because kana is the mode being set, and
+            ' the number and group buttons are left free to switch.
+            Me.ToolBar1.Buttons.Item(frmMainButtons.Del).Enabled = False
+            Me.ToolBar1.Buttons.Item(frmMainButtons.NUMBER).Pushed = False
+            Me.ToolBar1.Buttons.Item(frmMainButtons.GROUP).Pushed = False
+            Me.ToolBar1.Buttons.Item(frmMainButtons.KANA).Pushed = True
             ButtonStatus = eDispMode.KANA
-            Me.ToolBar1.Buttons.Item(7).Enabled = False
-            Me.ToolBar1.Buttons.Item(8).Enabled = True
-            Me.ToolBar1.Buttons.Item(9).Enabled = True
+            Me.ToolBar1.Buttons.Item(frmMainButtons.KANA).Enabled = False
+            Me.ToolBar1.Buttons.Item(frmMainButtons.NUMBER).Enabled = True
+            Me.ToolBar1.Buttons.Item(frmMainButtons.GROUP).Enabled = True
             ChangeDispMode(eDispMode.KANA)
         End If
     End Sub
@@ -620,8 +620,8 @@ lbl_continue:
             subListDispG(tab)
         End If
 exitResult:
-        ' Button 4 is disabled after every list refresh.
-        Me.ToolBar1.Buttons.Item(4).Enabled = False
+        ' The delete button is disabled after every list refresh.
+        Me.ToolBar1.Buttons.Item(frmMainButtons.Del).Enabled = False
     End Sub
 
     Private Sub CreateSub()
@@ -635,10 +635,10 @@ exitResult:
             ' up here.
             If Vcds Is Nothing Then
                 Vcds = New ArrayList
-                Me.ToolBar1.Buttons.Item(7).Pushed = True
-                Me.ToolBar1.Buttons.Item(7).Enabled = False
-                Me.ToolBar1.Buttons.Item(8).Enabled = True
-                Me.ToolBar1.Buttons.Item(9).Enabled = True
+                Me.ToolBar1.Buttons.Item(frmMainButtons.KANA).Pushed = True
+                Me.ToolBar1.Buttons.Item(frmMainButtons.KANA).Enabled = False
+                Me.ToolBar1.Buttons.Item(frmMainButtons.NUMBER).Enabled = True
+                Me.ToolBar1.Buttons.Item(frmMainButtons.GROUP).Enabled = True
             End If
             Vcds.Add(frm.vCard)
 
@@ -651,7 +651,7 @@ exitResult:
             Me.mnuExport.Enabled = True
             Me.mnuNamedSave.Enabled = True
             Me.mnuMemRenum.Enabled = True
-            Me.ToolBar1.Buttons.Item(1).Enabled = True
+            Me.ToolBar1.Buttons.Item(frmMainButtons.Save).Enabled = True
             EditFlag = True
         End If
         ' photofile is deleted whether the dialog was confirmed or cancelled.

@@ -14,13 +14,13 @@ Partial Public Class vce
         '押されたボタンによって機能を割り振る
         Select Case ToolBar1.Buttons.IndexOf(e.Button)
             ' Indexes 2, 5 and 6 have no action here.
-            Case 0 '開く
+            Case frmMainButtons.Open '開く
                 OpenSub()
-            Case 1 '保存
+            Case frmMainButtons.Save '保存
                 Save()
-            Case 3 '追加
+            Case frmMainButtons.Create '追加
                 CreateSub()
-            Case 4 '削除
+            Case frmMainButtons.Del '削除
                 EditFlag = True
                 ' calpos is -1 when nothing was selected, and CurPosSet gets it as it is.
                 Dim calpos As Integer = subDel()
@@ -29,32 +29,32 @@ Partial Public Class vce
             ' The three sort buttons act as a radio group: the chosen one is disabled and the
             ' others are re-enabled and released. The list is redrawn only when the mode really
             ' changes.
-            Case 7 'あいうえお
-                ToolBar1.Buttons(7).Enabled = False
-                ToolBar1.Buttons(8).Enabled = True
-                ToolBar1.Buttons(9).Enabled = True
-                ToolBar1.Buttons(8).Pushed = False
-                ToolBar1.Buttons(9).Pushed = False
+            Case frmMainButtons.KANA 'あいうえお
+                ToolBar1.Buttons(frmMainButtons.KANA).Enabled = False
+                ToolBar1.Buttons(frmMainButtons.NUMBER).Enabled = True
+                ToolBar1.Buttons(frmMainButtons.GROUP).Enabled = True
+                ToolBar1.Buttons(frmMainButtons.NUMBER).Pushed = False
+                ToolBar1.Buttons(frmMainButtons.GROUP).Pushed = False
                 If ButtonStatus <> eDispMode.KANA Then
                     ButtonStatus = eDispMode.KANA
                     ChangeDispMode(eDispMode.KANA)
                 End If
-            Case 8 '数字
-                ToolBar1.Buttons(8).Enabled = False
-                ToolBar1.Buttons(7).Enabled = True
-                ToolBar1.Buttons(9).Enabled = True
-                ToolBar1.Buttons(7).Pushed = False
-                ToolBar1.Buttons(9).Pushed = False
+            Case frmMainButtons.NUMBER '数字
+                ToolBar1.Buttons(frmMainButtons.NUMBER).Enabled = False
+                ToolBar1.Buttons(frmMainButtons.KANA).Enabled = True
+                ToolBar1.Buttons(frmMainButtons.GROUP).Enabled = True
+                ToolBar1.Buttons(frmMainButtons.KANA).Pushed = False
+                ToolBar1.Buttons(frmMainButtons.GROUP).Pushed = False
                 If ButtonStatus <> eDispMode.NUMBER Then
                     ButtonStatus = eDispMode.NUMBER
                     ChangeDispMode(eDispMode.NUMBER)
                 End If
-            Case 9 'グループ
-                ToolBar1.Buttons(9).Enabled = False
-                ToolBar1.Buttons(7).Enabled = True
-                ToolBar1.Buttons(8).Enabled = True
-                ToolBar1.Buttons(7).Pushed = False
-                ToolBar1.Buttons(8).Pushed = False
+            Case frmMainButtons.GROUP 'グループ
+                ToolBar1.Buttons(frmMainButtons.GROUP).Enabled = False
+                ToolBar1.Buttons(frmMainButtons.KANA).Enabled = True
+                ToolBar1.Buttons(frmMainButtons.NUMBER).Enabled = True
+                ToolBar1.Buttons(frmMainButtons.KANA).Pushed = False
+                ToolBar1.Buttons(frmMainButtons.NUMBER).Pushed = False
                 If ButtonStatus <> eDispMode.GROUP Then
                     ButtonStatus = eDispMode.GROUP
                     ChangeDispMode(eDispMode.GROUP)
@@ -72,7 +72,7 @@ Partial Public Class vce
         splitVer = verString.Split(".")
 
         Me.Text = Me.ProductName & "  Ver " & _
-                    splitVer(0) & "." & splitVer(1) & "b"
+                    splitVer(0) & "." & splitVer(1) & VerBeta
 
         '注意書きの確認
         Dim cs As New clsConfig("Programs")
@@ -124,10 +124,10 @@ Partial Public Class vce
             System.IO.File.Delete(fcname)
         End Try
 
-        ToolBar1.Buttons(7).Pushed = True
-        ToolBar1.Buttons(7).Enabled = False
-        ToolBar1.Buttons(8).Enabled = False
-        ToolBar1.Buttons(9).Enabled = False
+        ToolBar1.Buttons(frmMainButtons.KANA).Pushed = True
+        ToolBar1.Buttons(frmMainButtons.KANA).Enabled = False
+        ToolBar1.Buttons(frmMainButtons.NUMBER).Enabled = False
+        ToolBar1.Buttons(frmMainButtons.GROUP).Enabled = False
         DispModeFlag = eDispMode.KANA
         ChangeDispMode(DispModeFlag)
 
@@ -234,47 +234,47 @@ Partial Public Class vce
     ''' Unlike the toolbar, the menu redraws the list even when this mode is already active.
     ''' </summary>
     Private Sub mnuAIUEO_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuAIUEO.Click
-        ToolBar1.Buttons(7).Pushed = True
+        ToolBar1.Buttons(frmMainButtons.KANA).Pushed = True
         ButtonStatus = eDispMode.KANA
-        ToolBar1.Buttons(7).Enabled = False
-        ToolBar1.Buttons(8).Enabled = True
-        ToolBar1.Buttons(9).Enabled = True
-        ToolBar1.Buttons(8).Pushed = False
-        ToolBar1.Buttons(9).Pushed = False
+        ToolBar1.Buttons(frmMainButtons.KANA).Enabled = False
+        ToolBar1.Buttons(frmMainButtons.NUMBER).Enabled = True
+        ToolBar1.Buttons(frmMainButtons.GROUP).Enabled = True
+        ToolBar1.Buttons(frmMainButtons.NUMBER).Pushed = False
+        ToolBar1.Buttons(frmMainButtons.GROUP).Pushed = False
         ChangeDispMode(eDispMode.KANA)
     End Sub
 
     Private Sub mnuMEMNumber_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuMEMNumber.Click
-        ToolBar1.Buttons(8).Pushed = True
+        ToolBar1.Buttons(frmMainButtons.NUMBER).Pushed = True
         ButtonStatus = eDispMode.NUMBER
-        ToolBar1.Buttons(8).Enabled = False
-        ToolBar1.Buttons(7).Enabled = True
-        ToolBar1.Buttons(9).Enabled = True
-        ToolBar1.Buttons(7).Pushed = False
-        ToolBar1.Buttons(9).Pushed = False
+        ToolBar1.Buttons(frmMainButtons.NUMBER).Enabled = False
+        ToolBar1.Buttons(frmMainButtons.KANA).Enabled = True
+        ToolBar1.Buttons(frmMainButtons.GROUP).Enabled = True
+        ToolBar1.Buttons(frmMainButtons.KANA).Pushed = False
+        ToolBar1.Buttons(frmMainButtons.GROUP).Pushed = False
         ChangeDispMode(eDispMode.NUMBER)
     End Sub
 
     Private Sub mnuGroup_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuGroup.Click
-        ToolBar1.Buttons(9).Pushed = True
+        ToolBar1.Buttons(frmMainButtons.GROUP).Pushed = True
         ButtonStatus = eDispMode.GROUP
-        ToolBar1.Buttons(9).Enabled = False
-        ToolBar1.Buttons(7).Enabled = True
-        ToolBar1.Buttons(8).Enabled = True
-        ToolBar1.Buttons(7).Pushed = False
-        ToolBar1.Buttons(8).Pushed = False
+        ToolBar1.Buttons(frmMainButtons.GROUP).Enabled = False
+        ToolBar1.Buttons(frmMainButtons.KANA).Enabled = True
+        ToolBar1.Buttons(frmMainButtons.NUMBER).Enabled = True
+        ToolBar1.Buttons(frmMainButtons.KANA).Pushed = False
+        ToolBar1.Buttons(frmMainButtons.NUMBER).Pushed = False
         ChangeDispMode(eDispMode.GROUP)
     End Sub
 
     Private Sub ListView1_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
         ' Delete and edit commands are enabled only while at least one row is selected.
         If ListView1.SelectedIndices.Count = 0 Then
-            ToolBar1.Buttons(4).Enabled = False
+            ToolBar1.Buttons(frmMainButtons.Del).Enabled = False
             mnuDelete.Enabled = False
             cmnuDel.Enabled = False
             cmnuEdit.Enabled = False
         Else
-            ToolBar1.Buttons(4).Enabled = True
+            ToolBar1.Buttons(frmMainButtons.Del).Enabled = True
             mnuDelete.Enabled = True
             cmnuDel.Enabled = True
             cmnuEdit.Enabled = True

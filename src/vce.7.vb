@@ -22,8 +22,8 @@ Partial Public Class vce
     End Sub
 
     Private Sub TabControl1_DoubleClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles TabControl1.DoubleClick
-        ' Renaming is allowed only while toolbar button 9 is pushed.
-        If ToolBar1.Buttons(9).Pushed Then
+        ' Renaming is allowed only while the group button is pushed.
+        If ToolBar1.Buttons(frmMainButtons.GROUP).Pushed Then
             Dim f As New SetGroupNameSub
             ' Tab text is "number name". The leading number picks the group, and a non-numeric
             ' start fails the Int32 conversion.
@@ -46,15 +46,15 @@ Partial Public Class vce
 
 	' ListView1の選択状態の変更
 	Private Sub ListView1_SelectedIndexChanged_1(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ListView1.SelectedIndexChanged
-		' Toolbar button 4 and the three delete and edit menu items are enabled only while a
+		' The delete button and the three delete and edit menu items are enabled only while a
 		' contact is selected.
 		If ListView1.SelectedIndices.Count = 0 Then
-			ToolBar1.Buttons.Item(4).Enabled = False
+			ToolBar1.Buttons.Item(frmMainButtons.Del).Enabled = False
 			mnuDelete.Enabled = False
 			cmnuDel.Enabled = False
 			cmnuEdit.Enabled = False
 		Else
-			ToolBar1.Buttons.Item(4).Enabled = True
+			ToolBar1.Buttons.Item(frmMainButtons.Del).Enabled = True
 			mnuDelete.Enabled = True
 			cmnuDel.Enabled = True
 			cmnuEdit.Enabled = True
