@@ -34,7 +34,7 @@ Partial Public Class Form2
     Friend WithEvents Label8 As System.Windows.Forms.Label
     Friend WithEvents Label12 As System.Windows.Forms.Label
     Friend WithEvents txtADDRESS As System.Windows.Forms.TextBox
-    Friend WithEvents chkSeacret As System.Windows.Forms.CheckBox
+    Friend WithEvents chkSecret As System.Windows.Forms.CheckBox
     Friend WithEvents txtURL As System.Windows.Forms.TextBox
     Friend WithEvents Label14 As System.Windows.Forms.Label
     Friend WithEvents Label15 As System.Windows.Forms.Label
@@ -157,7 +157,7 @@ Partial Public Class Form2
         Me.combADRTYPE = New System.Windows.Forms.ComboBox
         Me.cmdCONSTELLATION = New System.Windows.Forms.Button
         Me.cmdURL = New System.Windows.Forms.Button
-        Me.chkSeacret = New System.Windows.Forms.CheckBox
+        Me.chkSecret = New System.Windows.Forms.CheckBox
         Me.txtREV = New System.Windows.Forms.TextBox
         Me.cmdEditGroup = New System.Windows.Forms.Button
         Me.ToolTip1 = New System.Windows.Forms.ToolTip(Me.components)
@@ -708,13 +708,13 @@ Partial Public Class Form2
         Me.cmdURL.Text = "URL"
         Me.ToolTip1.SetToolTip(Me.cmdURL, "URLページを表示します。")
         '
-        'chkSeacret
+        'chkSecret
         '
-        Me.chkSeacret.Location = New System.Drawing.Point(148, 16)
-        Me.chkSeacret.Name = "chkSeacret"
-        Me.chkSeacret.Size = New System.Drawing.Size(84, 16)
-        Me.chkSeacret.TabIndex = 1
-        Me.chkSeacret.Text = "シークレット"
+        Me.chkSecret.Location = New System.Drawing.Point(148, 16)
+        Me.chkSecret.Name = "chkSecret"
+        Me.chkSecret.Size = New System.Drawing.Size(84, 16)
+        Me.chkSecret.TabIndex = 1
+        Me.chkSecret.Text = "シークレット"
         '
         'txtREV
         '
@@ -757,7 +757,7 @@ Partial Public Class Form2
         Me.AutoScaleBaseSize = New System.Drawing.Size(5, 12)
         Me.CancelButton = Me.cmdCANCEL
         Me.ClientSize = New System.Drawing.Size(640, 618)
-        Me.Controls.AddRange(New System.Windows.Forms.Control() {Me.Label20, Me.PictureBox1, Me.cmdEditGroup, Me.txtREV, Me.txtBYEAR, Me.txtMEMO, Me.txtHOBBY, Me.txtName, Me.txtFURIKANA, Me.txtNUMBER, Me.txtADDRESS, Me.txtURL, Me.txtBMONTH, Me.txtBDAY, Me.chkSeacret, Me.cmdURL, Me.cmdCONSTELLATION, Me.combADRTYPE, Me.cmdOK, Me.Label15, Me.Label16, Me.GroupBox3, Me.GroupBox1, Me.combGROUPNO, Me.Label1, Me.Label2, Me.Label3, Me.Label9, Me.GroupBox2, Me.Label12, Me.Label14, Me.Label17, Me.cmbSTAR, Me.cmbBLOODTYPE, Me.Label18, Me.Label19, Me.Label22, Me.cmdCANCEL})
+        Me.Controls.AddRange(New System.Windows.Forms.Control() {Me.Label20, Me.PictureBox1, Me.cmdEditGroup, Me.txtREV, Me.txtBYEAR, Me.txtMEMO, Me.txtHOBBY, Me.txtName, Me.txtFURIKANA, Me.txtNUMBER, Me.txtADDRESS, Me.txtURL, Me.txtBMONTH, Me.txtBDAY, Me.chkSecret, Me.cmdURL, Me.cmdCONSTELLATION, Me.combADRTYPE, Me.cmdOK, Me.Label15, Me.Label16, Me.GroupBox3, Me.GroupBox1, Me.combGROUPNO, Me.Label1, Me.Label2, Me.Label3, Me.Label9, Me.GroupBox2, Me.Label12, Me.Label14, Me.Label17, Me.cmbSTAR, Me.cmbBLOODTYPE, Me.Label18, Me.Label19, Me.Label22, Me.cmdCANCEL})
         Me.HelpButton = True
         Me.Icon = CType(resources.GetObject("$this.Icon"), System.Drawing.Icon)
         Me.Name = "Form2"

@@ -43,7 +43,7 @@ Public Class Form2
     Private NorOrgImg As Bitmap
 
     ''' <summary>
-    ''' An empty XReducation in vc marks a new entry; ms is the slot availability passed on to
+    ''' An empty XReduction in vc marks a new entry; ms is the slot availability passed on to
     ''' setMem.
     ''' </summary>
     Friend Sub New(ByVal vc As Module1.strvCard, ByVal ms() As Boolean)
@@ -122,19 +122,19 @@ Public Class Form2
         Next i
 
         ' New entry: there is nothing to load, so the defaults stay and the rest is skipped.
-        If vcd.XReducation = "" Then
+        If vcd.XReduction = "" Then
             'メモリ番号が無い場合のみ情報を消す
             Me.combGROUPNO.SelectedIndex = 0
             Me.ChangeFlag = False
             Me.cmdOK.Enabled = False
             Return      '処理を抜けます。
         Else
-            Me.txtNUMBER.Text = vcd.XReducation
+            Me.txtNUMBER.Text = vcd.XReduction
             Me.combGROUPNO.SelectedIndex = CInt(vcd.XGno)
         End If
 
         Me.txtName.Text = vcd.Name
-        Me.txtFURIKANA.Text = vcd.SordString
+        Me.txtFURIKANA.Text = vcd.SortString
 
         'リビジョンの設定
         If vcd.Rev <> "" Then
@@ -152,9 +152,9 @@ Public Class Form2
             ' Any other class value leaves the check box unchanged.
             Select Case vcd.vcClass.ToUpper
                 Case "PUBLIC"
-                    Me.chkSeacret.Checked = False
+                    Me.chkSecret.Checked = False
                 Case "PRIVATE"
-                    Me.chkSeacret.Checked = True
+                    Me.chkSecret.Checked = True
             End Select
         End If
 
@@ -503,7 +503,7 @@ Public Class Form2
         '写真
         If vcd.Photo IsNot Nothing AndAlso vcd.Photo <> "" Then
             If vcd.PhotoData IsNot Nothing AndAlso vcd.PhotoData <> "" Then
-                photofile = Base64Decord(vcd.PhotoData)
+                photofile = Base64Decode(vcd.PhotoData)
                 '画像を代入します
                 Me.NorImg = CType(Bitmap.FromFile(Module1.photofile), Bitmap)
                 ' The clone is what the picture box shows and what Form2_Closing disposes; the
@@ -519,7 +519,7 @@ Public Class Form2
     End Sub
 
     '誕生日による星座計算
-    Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdCONSTELLATION.Click
+    Private Sub cmdCONSTELLATION_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdCONSTELLATION.Click
         Dim BDAY As Integer
 
         ' Needs both month and day; the year is ignored. Each month splits at a boundary day, and
@@ -1015,7 +1015,7 @@ Public Class Form2
         End If
 
         '新規のメモ設定
-        If Me.vcd.XReducation = "" Then
+        If Me.vcd.XReduction = "" Then
             ' New entries get a memory number from setMem. Cancelling it leaves this dialog open
             ' with its changes kept.
             Dim sm As setMem = New setMem(Me.mems)
@@ -1040,13 +1040,13 @@ Public Class Form2
         vCard.FullName = txtName.Text
 
         'ヨミ
-        vCard.SordString = Me.txtFURIKANA.Text
+        vCard.SortString = Me.txtFURIKANA.Text
 
         'メモリ番号
-        vCard.XReducation = Me.txtNUMBER.Text
+        vCard.XReduction = Me.txtNUMBER.Text
 
         'シークレット
-        Select Case Me.chkSeacret.Checked
+        Select Case Me.chkSecret.Checked
             Case False
                 Me.vCard.vcClass = "PUBLIC"
             Case True
@@ -1448,7 +1448,7 @@ Public Class Form2
         End If
     End Sub
 
-    Private Sub chkSeacret_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles chkSeacret.CheckedChanged
+    Private Sub chkSeacret_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles chkSecret.CheckedChanged
         Me.ChangeFlag = True
         Me.cmdOK.Enabled = True
     End Sub

@@ -111,7 +111,7 @@ Module Module1
         Dim ProductId As String
         Dim Name As String
         Dim FullName As String
-        Dim SordString As String
+        Dim SortString As String
         Dim NickName As String
         Dim Org() As String
 
@@ -128,7 +128,7 @@ Module Module1
         ''' <summary>
         ''' Text form of the memory number; MemRenum writes each record's zero-based position here.
         ''' </summary>
-        Dim XReducation As String
+        Dim XReduction As String
         Dim XGno As String
         Dim XHobby As String
         Dim XConstellation As String

@@ -362,7 +362,7 @@ Module Module2
     ''' <param name="b64">Base64変形した文字列</param>
     ''' <returns>一時ファイル名</returns>
     ''' <remarks>Base64の文字列をデコードして一時ファイルに保存する</remarks>
-    Public Function Base64Decord(ByVal b64 As String) As String
+    Public Function Base64Decode(ByVal b64 As String) As String
         Dim txt As String = b64
         ' Decoding runs before the temp file is created, so invalid Base64 throws FormatException
         ' and leaves no file. FromBase64String ignores white space, so folded lines decode as one.
@@ -381,7 +381,7 @@ Module Module2
     ''' <param name="InFileName">Base64エンコードするファイル名</param>
     ''' <returns>Base64形式の文字列</returns>
     ''' <remarks></remarks>
-    Public Function Base64Encord(ByVal InFileName As String) As String
+    Public Function Base64Encode(ByVal InFileName As String) As String
         Dim fs As New FileStream(InFileName, FileMode.Open, FileAccess.Read)
         ' The whole file is read into memory, so its length must fit in an Integer.
         Dim ba As Byte() = New Byte(fs.Length - 1) {}
@@ -412,7 +412,7 @@ Module Module2
         For i = 0 To vCards.Count - 1
             CardWork = vCards.Item(i)
             ' The zero-based position becomes the memory number, converted to text.
-            CardWork.XReducation = i
+            CardWork.XReduction = i
             ' CardWork is a copy of the structure; without this write-back the new number is lost.
             vCards.Item(i) = CardWork
         Next i

@@ -3,8 +3,8 @@
 ''' </summary>
 Public Class SetGroupNameSub
 
-    Public GroupeNumber As String
-    Public GroupeName As String
+    Public GroupNumber As String
+    Public GroupName As String
 
     Public Sub New()
         MyBase.New()
@@ -15,11 +15,11 @@ Public Class SetGroupNameSub
     End Sub
 
     Private Sub SetGroupNameSub_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
-        lblNumber.Text = GroupeNumber
-        txtName.Text = GroupeName
+        lblNumber.Text = GroupNumber
+        txtName.Text = GroupName
     End Sub
 
     Private Sub cmdOK_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdOK.Click
-        GroupeName = txtName.Text
+        GroupName = txtName.Text
     End Sub
 End Class

@@ -39,7 +39,7 @@ Partial Public Class SetPosition
         Dim Deg As String
         Dim Min As String
         Dim Sec As String
-        Dim openBracketIndex As Integer
+        Dim startIndex As Integer
         Dim degIndex As Integer
         Dim minIndex As Integer
         Dim secIndex As Integer
@@ -48,42 +48,42 @@ Partial Public Class SetPosition
         Try
             If txtPosition.Text.IndexOf("東経") > -1 AndAlso txtPosition.Text.IndexOf("北緯") > -1 Then
                 ' Plus 2 skips the two-character marker.
-                openBracketIndex = txtPosition.Text.IndexOf("北緯") + 2
-                degIndex = txtPosition.Text.IndexOf("度", openBracketIndex) + 1
+                startIndex = txtPosition.Text.IndexOf("北緯") + 2
+                degIndex = txtPosition.Text.IndexOf("度", startIndex) + 1
                 ' The length drops the trailing marker: for "北緯35度40分12秒", start is 2 and degIndex is
                 ' 5, so Deg is "35".
-                Deg = txtPosition.Text.Substring(openBracketIndex, degIndex - openBracketIndex - 1)
+                Deg = txtPosition.Text.Substring(startIndex, degIndex - startIndex - 1)
                 minIndex = txtPosition.Text.IndexOf("分", degIndex) + 1
                 Min = txtPosition.Text.Substring(degIndex, minIndex - degIndex - 1)
                 secIndex = txtPosition.Text.IndexOf("秒", minIndex) + 1
                 Sec = txtPosition.Text.Substring(minIndex, secIndex - minIndex - 1)
                 Me.nPosition = PositionText(Deg, Min, Sec)
 
-                openBracketIndex = txtPosition.Text.IndexOf("東経") + 2
-                degIndex = txtPosition.Text.IndexOf("度", openBracketIndex) + 1
-                Deg = txtPosition.Text.Substring(openBracketIndex, degIndex - openBracketIndex - 1)
+                startIndex = txtPosition.Text.IndexOf("東経") + 2
+                degIndex = txtPosition.Text.IndexOf("度", startIndex) + 1
+                Deg = txtPosition.Text.Substring(startIndex, degIndex - startIndex - 1)
                 minIndex = txtPosition.Text.IndexOf("分", degIndex) + 1
                 Min = txtPosition.Text.Substring(degIndex, minIndex - degIndex - 1)
                 secIndex = txtPosition.Text.IndexOf("秒", minIndex) + 1
                 Sec = txtPosition.Text.Substring(minIndex, secIndex - minIndex - 1)
                 Me.ePosition = PositionText(Deg, Min, Sec)
             ElseIf txtPosition.Text.IndexOf("E") > -1 AndAlso txtPosition.Text.IndexOf("N") > -1 Then
-                degIndex = txtPosition.Text.IndexOf("E") + 1
-                minIndex = txtPosition.Text.IndexOf("°", degIndex) + 1
-                Deg = txtPosition.Text.Substring(degIndex, minIndex - degIndex - 1)
-                secIndex = txtPosition.Text.IndexOf("′", minIndex) + 1
-                Min = txtPosition.Text.Substring(minIndex, secIndex - minIndex - 1)
-                Dim malformedCharacterIndex As Integer = txtPosition.Text.IndexOf("″", secIndex) + 1
-                Sec = txtPosition.Text.Substring(secIndex, malformedCharacterIndex - secIndex - 1)
+                startIndex = txtPosition.Text.IndexOf("E") + 1
+                degIndex = txtPosition.Text.IndexOf("°", startIndex) + 1
+                Deg = txtPosition.Text.Substring(startIndex, degIndex - startIndex - 1)
+                minIndex = txtPosition.Text.IndexOf("′", degIndex) + 1
+                Min = txtPosition.Text.Substring(degIndex, minIndex - degIndex - 1)
+                secIndex = txtPosition.Text.IndexOf("″", minIndex) + 1
+                Sec = txtPosition.Text.Substring(minIndex, secIndex - minIndex - 1)
                 Me.ePosition = PositionText(Deg, Min, Sec)
 
-                degIndex = txtPosition.Text.IndexOf("N") + 1
-                minIndex = txtPosition.Text.IndexOf("°", degIndex) + 1
-                Deg = txtPosition.Text.Substring(degIndex, minIndex - degIndex - 1)
-                secIndex = txtPosition.Text.IndexOf("′", minIndex) + 1
-                Min = txtPosition.Text.Substring(minIndex, secIndex - minIndex - 1)
-                malformedCharacterIndex = txtPosition.Text.IndexOf("″", secIndex) + 1
-                Sec = txtPosition.Text.Substring(secIndex, malformedCharacterIndex - secIndex - 1)
+                startIndex = txtPosition.Text.IndexOf("N") + 1
+                degIndex = txtPosition.Text.IndexOf("°", startIndex) + 1
+                Deg = txtPosition.Text.Substring(startIndex, degIndex - startIndex - 1)
+                minIndex = txtPosition.Text.IndexOf("′", degIndex) + 1
+                Min = txtPosition.Text.Substring(degIndex, minIndex - degIndex - 1)
+                secIndex = txtPosition.Text.IndexOf("″", minIndex) + 1
+                Sec = txtPosition.Text.Substring(minIndex, secIndex - minIndex - 1)
                 Me.nPosition = PositionText(Deg, Min, Sec)
             Else
                 MsgBox("フォーマットが違います")

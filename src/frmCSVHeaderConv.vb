@@ -5,7 +5,7 @@ Imports System.Windows.Forms
 
 ''' <summary>
 ''' Maps each program field in hdr1s to an imported CSV column in hdr2s. The caller reads the result
-''' back through indexs.
+''' back through indexes.
 ''' </summary>
 Public Class frmCSVHeaderConv
     Inherits System.Windows.Forms.Form
@@ -42,7 +42,7 @@ Public Class frmCSVHeaderConv
     ''' <summary>
     ''' After OK, every unchecked row reads -1.
     ''' </summary>
-    Public ReadOnly Property indexs() As Integer()
+    Public ReadOnly Property indexes() As Integer()
         Get
             Return hdidx
         End Get
@@ -96,8 +96,8 @@ Public Class frmCSVHeaderConv
         Dim r As Boolean = False
         f.vcehdrs = hdr1s
         f.index = SelectedIndex
-        f.heders = hdr2s
-        f.indexs = hdidx
+        f.headers = hdr2s
+        f.indexes = hdidx
         If f.ShowDialog = Windows.Forms.DialogResult.OK Then
             If f.index = -1 Then
                 ListView1.Items(SelectedIndex).SubItems(1).Text = ""

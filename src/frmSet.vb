@@ -20,12 +20,12 @@ Public Class frmSet
     ''' </summary>
     Private Sub frmSet_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Dim cfg As New clsConfig("Programs")
-        Dim i As String
-        i = cfg("Map")
-        If i = "" Then
+        Dim mapSetting As String
+        mapSetting = cfg("Map")
+        If mapSetting = "" Then
             cmbMapSel.SelectedIndex = 0
         Else
-            cmbMapSel.SelectedIndex = CInt(i)
+            cmbMapSel.SelectedIndex = CInt(mapSetting)
         End If
     End Sub
 

@@ -20,7 +20,7 @@ Public Class frmSubHeaderChange
 #End Region
 
     ''' <summary>
-    ''' idx is a row of vcehdrs and indexs on entry, and the chosen position in heders on exit.
+    ''' idx is a row of vcehdrs and indexes on entry, and the chosen position in headers on exit.
     ''' </summary>
     Dim hdr1s() As String
     Dim hdr2s() As String
@@ -33,13 +33,13 @@ Public Class frmSubHeaderChange
         End Set
     End Property
 
-    WriteOnly Property heders() As String()
+    WriteOnly Property headers() As String()
         Set(ByVal Value As String())
             hdr2s = Value
         End Set
     End Property
 
-    WriteOnly Property indexs() As Integer()
+    WriteOnly Property indexes() As Integer()
         Set(ByVal Value As Integer())
             hdidxs = Value
         End Set
@@ -55,7 +55,7 @@ Public Class frmSubHeaderChange
     End Property
 
     ''' <summary>
-    ''' vcehdrs, heders, indexs and index must all be set before the form loads.
+    ''' vcehdrs, headers, indexes and index must all be set before the form loads.
     ''' </summary>
     Private Sub frmSubHeaderChange_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Dim i As Integer
@@ -66,7 +66,7 @@ Public Class frmSubHeaderChange
             ComboBox1.Items.Add(hdr2s(i))
         Next i
 
-        ' A negative entry in indexs leaves the list unselected.
+        ' A negative entry in indexes leaves the list unselected.
         If hdidxs(idx) > -1 Then
             ComboBox1.SelectedIndex = hdidxs(idx)
         End If

@@ -24,7 +24,7 @@ Partial Public Class vce
         Me.mnuVer21 = New System.Windows.Forms.MenuItem
         Me.mnuCSVOut = New System.Windows.Forms.MenuItem
         Me.mnuCSVOutE = New System.Windows.Forms.MenuItem
-        Me.mnuInPort = New System.Windows.Forms.MenuItem
+        Me.mnuImport = New System.Windows.Forms.MenuItem
         Me.mnuCSVIn = New System.Windows.Forms.MenuItem
         Me.MenuItem5 = New System.Windows.Forms.MenuItem
         Me.MenuItem6 = New System.Windows.Forms.MenuItem
@@ -46,7 +46,7 @@ Partial Public Class vce
         Me.mnuHelp = New System.Windows.Forms.MenuItem
         Me.mnuHelpIndex = New System.Windows.Forms.MenuItem
         Me.MenuItem3 = New System.Windows.Forms.MenuItem
-        Me.mnuABout = New System.Windows.Forms.MenuItem
+        Me.mnuAbout = New System.Windows.Forms.MenuItem
         Me.ToolTip1 = New System.Windows.Forms.ToolTip(Me.components)
         Me.OpenFileDialog1 = New System.Windows.Forms.OpenFileDialog
         Me.SaveFileDialog1 = New System.Windows.Forms.SaveFileDialog
@@ -122,7 +122,7 @@ Partial Public Class vce
         'mnuFile
         '
         Me.mnuFile.Index = 0
-        Me.mnuFile.MenuItems.AddRange(New System.Windows.Forms.MenuItem() {Me.MenuItem2, Me.mnuSave, Me.mnuNamedSave, Me.MenuItem7, Me.mnuExport, Me.mnuInPort, Me.MenuItem5, Me.MenuItem6})
+        Me.mnuFile.MenuItems.AddRange(New System.Windows.Forms.MenuItem() {Me.MenuItem2, Me.mnuSave, Me.mnuNamedSave, Me.MenuItem7, Me.mnuExport, Me.mnuImport, Me.MenuItem5, Me.MenuItem6})
         Me.mnuFile.Shortcut = System.Windows.Forms.Shortcut.CtrlShiftF
         Me.mnuFile.Text = "ファイル"
         '
@@ -170,11 +170,11 @@ Partial Public Class vce
         Me.mnuCSVOutE.Index = 2
         Me.mnuCSVOutE.Text = "CSV for Excel"
         '
-        'mnuInPort
+        'mnuImport
         '
-        Me.mnuInPort.Index = 5
-        Me.mnuInPort.MenuItems.AddRange(New System.Windows.Forms.MenuItem() {Me.mnuCSVIn})
-        Me.mnuInPort.Text = "インポート"
+        Me.mnuImport.Index = 5
+        Me.mnuImport.MenuItems.AddRange(New System.Windows.Forms.MenuItem() {Me.mnuCSVIn})
+        Me.mnuImport.Text = "インポート"
         '
         'mnuCSVIn
         '
@@ -276,7 +276,7 @@ Partial Public Class vce
         'mnuHelp
         '
         Me.mnuHelp.Index = 4
-        Me.mnuHelp.MenuItems.AddRange(New System.Windows.Forms.MenuItem() {Me.mnuHelpIndex, Me.MenuItem3, Me.mnuABout})
+        Me.mnuHelp.MenuItems.AddRange(New System.Windows.Forms.MenuItem() {Me.mnuHelpIndex, Me.MenuItem3, Me.mnuAbout})
         Me.mnuHelp.Text = "ヘルプ"
         '
         'mnuHelpIndex
@@ -289,10 +289,10 @@ Partial Public Class vce
         Me.MenuItem3.Index = 1
         Me.MenuItem3.Text = "-"
         '
-        'mnuABout
+        'mnuAbout
         '
-        Me.mnuABout.Index = 2
-        Me.mnuABout.Text = "cveについて"
+        Me.mnuAbout.Index = 2
+        Me.mnuAbout.Text = "cveについて"
         '
         'ToolBarButton1
         '
@@ -559,7 +559,7 @@ Partial Public Class vce
             Next
         ElseIf (ToolBar1.Buttons(frmMainButtons.KANA).Pushed = True) Then
             ChangeDispMode(eDispMode.KANA)
-            Dim sTMP As String = vcd.SordString
+            Dim sTMP As String = vcd.SortString
             Dim s As String = TopCharConv(sTMP)
 
             Dim i As Integer

@@ -6,15 +6,15 @@ Partial Public Class vce
     ' 一覧表示
     Private sub subListDisp(ByVal cf As Char, ByVal ce As Char)
         ' Lists cards whose reading starts with a character from cf to ce. Columns are filled in
-        ' this order: XReducation, group, Name, SordString, phone, address.
+        ' this order: XReduction, group, Name, SortString, phone, address.
         Dim cntv, cntp As Integer
         Dim str As String
         Dim str2() As String
         vcdstmp = New ArrayList
 
         If vcds IsNot Nothing Then
-            For Each csv As strvCard In vcds
-                vcdstmp.Add(csv)
+            For Each card As strvCard In vcds
+                vcdstmp.Add(card)
             Next
 
             ' Sorting a copy leaves vcds in its original order.
@@ -24,41 +24,41 @@ Partial Public Class vce
         ListView1.Items.Clear()
 
         If vcds IsNot Nothing Then
-            For Each csv As strvCard In vcdstmp
+            For Each card As strvCard In vcdstmp
                 ' cf and ce are inclusive bounds compared by character code, so each row covers
                 ' one contiguous code range.
-                If csv.SordString.Chars(0) >= cf And csv.SordString.Chars(0) <= ce Then
-                    Dim item1 As ListViewItem = ListView1.Items.Add(csv.XReducation)
+                If card.SortString.Chars(0) >= cf And card.SortString.Chars(0) <= ce Then
+                    Dim item1 As ListViewItem = ListView1.Items.Add(card.XReduction)
                     Dim grpno As Integer
                     ' The group column reads "N-name", for example "3-name" when GroupName(3) is
                     ' set, or just "3" when it is empty.
-                    If csv.XGno <> "" Then
-                        grpno = CType(csv.XGno, Integer)
+                    If card.XGno <> "" Then
+                        grpno = CType(card.XGno, Integer)
                         If GroupName(grpno) <> "" Then
-                            item1.SubItems.Add(csv.XGno & "-" & GroupName(grpno))
+                            item1.SubItems.Add(card.XGno & "-" & GroupName(grpno))
                         Else
-                            item1.SubItems.Add(csv.XGno)
+                            item1.SubItems.Add(card.XGno)
                         End If
                     Else
                         item1.SubItems.Add("")
                     End If
-                    item1.SubItems.Add(csv.Name)
-                    item1.SubItems.Add(csv.SordString)
-                    If csv.Tel IsNot Nothing Then
-                        Select Case csv.Tel.Length
+                    item1.SubItems.Add(card.Name)
+                    item1.SubItems.Add(card.SortString)
+                    If card.Tel IsNot Nothing Then
+                        Select Case card.Tel.Length
                             Case 0
                             Case 1
-                                item1.SubItems.Add(csv.Tel(0).Item)
+                                item1.SubItems.Add(card.Tel(0).Item)
                             Case Else
-                                str = (csv.Tel(0).Item)
+                                str = (card.Tel(0).Item)
                                 ' The outer loop keeps running after a match, so when several
                                 ' numbers carry PREF the last one wins. When none does, the first
                                 ' number stays. PREF is matched without regard to case.
-                                For cntv = 0 To csv.Tel.Length - 1
-                                    If csv.Tel(cntv).Types IsNot Nothing Then
-                                        For cntp = 0 To csv.Tel(cntv).Types.Length - 1
-                                            If csv.Tel(cntv).Types(cntp).ToUpper = "PREF" Then
-                                                str = (csv.Tel(cntv).Item)
+                                For cntv = 0 To card.Tel.Length - 1
+                                    If card.Tel(cntv).Types IsNot Nothing Then
+                                        For cntp = 0 To card.Tel(cntv).Types.Length - 1
+                                            If card.Tel(cntv).Types(cntp).ToUpper = "PREF" Then
+                                                str = (card.Tel(cntv).Item)
                                                 Exit For
                                             End If
                                         Next
@@ -72,8 +72,8 @@ Partial Public Class vce
 
                     ' Only the first address is shown, and only its second ';' field. For entries
                     ' built by subReadVCardD that field is "postal code street".
-                    If csv.Address IsNot Nothing AndAlso csv.Address(0).Item <> "" Then
-                        str2 = csv.Address(0).Item.Split(";"c)
+                    If card.Address IsNot Nothing AndAlso card.Address(0).Item <> "" Then
+                        str2 = card.Address(0).Item.Split(";"c)
                         item1.SubItems.Add(str2(1))
                     Else
                         item1.SubItems.Add("")
@@ -96,8 +96,8 @@ Partial Public Class vce
         vcdstmp = New ArrayList
 
         If vcds IsNot Nothing Then
-            For Each csv As strvCard In vcds
-                vcdstmp.Add(csv)
+            For Each card As strvCard In vcds
+                vcdstmp.Add(card)
             Next
 
             vcdstmp.Sort(New CompstrvCard)
@@ -109,33 +109,33 @@ Partial Public Class vce
         ' part before the first space. gn is a tab index, not a group number.
         Dim strr() As String = CType(TabControl1.TabPages(gn).Text, String).Split(" "c)
         Dim grpno As Integer = CInt(strr(0))
-        For Each csv As strvCard In vcdstmp
-            If csv.XGno <> "" AndAlso CInt(csv.XGno) = grpno Then
-                Dim item1 As ListViewItem = ListView1.Items.Add(csv.XReducation)
-                If csv.XGno <> "" Then
-                    Dim gn2 As Integer = CType(csv.XGno, Integer)
+        For Each card As strvCard In vcdstmp
+            If card.XGno <> "" AndAlso CInt(card.XGno) = grpno Then
+                Dim item1 As ListViewItem = ListView1.Items.Add(card.XReduction)
+                If card.XGno <> "" Then
+                    Dim gn2 As Integer = CType(card.XGno, Integer)
                     If GroupName(gn2) <> "" Then
-                        item1.SubItems.Add(csv.XGno & "-" & GroupName(gn2))
+                        item1.SubItems.Add(card.XGno & "-" & GroupName(gn2))
                     Else
-                        item1.SubItems.Add(csv.XGno)
+                        item1.SubItems.Add(card.XGno)
                     End If
                 Else
                     item1.SubItems.Add("")
                 End If
-                item1.SubItems.Add(csv.Name)
-                item1.SubItems.Add(csv.SordString)
-                If csv.Tel IsNot Nothing Then
-                    Select Case csv.Tel.Length
+                item1.SubItems.Add(card.Name)
+                item1.SubItems.Add(card.SortString)
+                If card.Tel IsNot Nothing Then
+                    Select Case card.Tel.Length
                         Case 0
                         Case 1
-                            item1.SubItems.Add(csv.Tel(0).Item)
+                            item1.SubItems.Add(card.Tel(0).Item)
                         Case Else
-                            str = (csv.Tel(0).Item)
-                            For cntv = 0 To csv.Tel.Length - 1
-                                If csv.Tel(cntv).Types IsNot Nothing Then
-                                    For cntp = 0 To csv.Tel(cntv).Types.Length - 1
-                                        If csv.Tel(cntv).Types(cntp).ToUpper = "PREF" Then
-                                            str = (csv.Tel(cntv).Item)
+                            str = (card.Tel(0).Item)
+                            For cntv = 0 To card.Tel.Length - 1
+                                If card.Tel(cntv).Types IsNot Nothing Then
+                                    For cntp = 0 To card.Tel(cntv).Types.Length - 1
+                                        If card.Tel(cntv).Types(cntp).ToUpper = "PREF" Then
+                                            str = (card.Tel(cntv).Item)
                                             Exit For
                                         End If
                                     Next
@@ -147,8 +147,8 @@ Partial Public Class vce
                     item1.SubItems.Add("")
                 End If
 
-                If csv.Address IsNot Nothing AndAlso csv.Address(0).Item <> "" Then
-                    str2 = csv.Address(0).Item.Split(";"c)
+                If card.Address IsNot Nothing AndAlso card.Address(0).Item <> "" Then
+                    str2 = card.Address(0).Item.Split(";"c)
                     item1.SubItems.Add(str2(1))
                 Else
                     item1.SubItems.Add("")
@@ -165,8 +165,8 @@ Partial Public Class vce
         vcdstmp = New ArrayList
 
         If vcds IsNot Nothing Then
-            For Each csv As strvCard In vcds
-                vcdstmp.Add(csv)
+            For Each card As strvCard In vcds
+                vcdstmp.Add(card)
             Next
 
             ' No filter here, so row i of ListView1 matches vcdstmp(i).
@@ -176,32 +176,32 @@ Partial Public Class vce
         ListView1.Items.Clear()
 
         If vcds IsNot Nothing Then
-            For Each csv As strvCard In vcdstmp
-                Dim item1 As ListViewItem = ListView1.Items.Add(csv.XReducation)
-                If csv.XGno <> "" Then
-                    Dim gn2 As Integer = CType(csv.XGno, Integer)
+            For Each card As strvCard In vcdstmp
+                Dim item1 As ListViewItem = ListView1.Items.Add(card.XReduction)
+                If card.XGno <> "" Then
+                    Dim gn2 As Integer = CType(card.XGno, Integer)
                     If GroupName(gn2) <> "" Then
-                        item1.SubItems.Add(csv.XGno & "-" & GroupName(gn2))
+                        item1.SubItems.Add(card.XGno & "-" & GroupName(gn2))
                     Else
-                        item1.SubItems.Add(csv.XGno)
+                        item1.SubItems.Add(card.XGno)
                     End If
                 Else
                     item1.SubItems.Add("")
                 End If
-                item1.SubItems.Add(csv.Name)
-                item1.SubItems.Add(csv.SordString)
-                If csv.Tel IsNot Nothing Then
-                    Select Case csv.Tel.Length
+                item1.SubItems.Add(card.Name)
+                item1.SubItems.Add(card.SortString)
+                If card.Tel IsNot Nothing Then
+                    Select Case card.Tel.Length
                         Case 0
                         Case 1
-                            item1.SubItems.Add(csv.Tel(0).Item)
+                            item1.SubItems.Add(card.Tel(0).Item)
                         Case Else
-                            str = (csv.Tel(0).Item)
-                            For cntv = 0 To csv.Tel.Length - 1
-                                If csv.Tel(cntv).Types IsNot Nothing Then
-                                    For cntp = 0 To csv.Tel(cntv).Types.Length - 1
-                                        If csv.Tel(cntv).Types(cntp).ToUpper = "PREF" Then
-                                            str = (csv.Tel(cntv).Item)
+                            str = (card.Tel(0).Item)
+                            For cntv = 0 To card.Tel.Length - 1
+                                If card.Tel(cntv).Types IsNot Nothing Then
+                                    For cntp = 0 To card.Tel(cntv).Types.Length - 1
+                                        If card.Tel(cntv).Types(cntp).ToUpper = "PREF" Then
+                                            str = (card.Tel(cntv).Item)
                                             Exit For
                                         End If
                                     Next
@@ -213,8 +213,8 @@ Partial Public Class vce
                     item1.SubItems.Add("")
                 End If
 
-                If csv.Address IsNot Nothing AndAlso csv.Address(0).Item <> "" Then
-                    str2 = csv.Address(0).Item.Split(";"c)
+                If card.Address IsNot Nothing AndAlso card.Address(0).Item <> "" Then
+                    str2 = card.Address(0).Item.Split(";"c)
                     item1.SubItems.Add(str2(1))
                 Else
                     item1.SubItems.Add("")
@@ -281,8 +281,8 @@ Partial Public Class vce
                 Exit Sub
             End If
 
-            For Each csv As strvCard In vcds
-                Dim str As String = csv.XGno
+            For Each card As strvCard In vcds
+                Dim str As String = card.XGno
                 If str <> "" Then
                     ' Counts cards per group number. XGno must be an integer from 0 to
                     ' GroupName.Length - 1 to index this array.

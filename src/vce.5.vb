@@ -56,13 +56,13 @@ R100:
                             ercd = 2
                             GoTo R200
                         End If
-                        If wk.xGno <> "" Then
-                            groupNo = CInt(wk.xGno)
+                        If wk.XGno <> "" Then
+                            groupNo = CInt(wk.XGno)
                             ' GroupName holds 0–19, so X-GNO must be in that range. A card without
                             ' X-GNO is put in group 0.
                             GroupName(groupNo) = wk.Categories
                         Else
-                            wk.xGno = "0"
+                            wk.XGno = "0"
                             GroupName(0) = ""
                         End If
                         chkFlag = 0
@@ -84,7 +84,7 @@ R100:
                     Case "FN"
                         wk.FullName = sarr(1)
                     Case "SORT-STRING"
-                        wk.SordString = sarr(1)
+                        wk.SortString = sarr(1)
                     Case "NICKNAME"
                         wk.NickName = sarr(1)
                     Case "ORG"
@@ -117,22 +117,22 @@ R100:
                     Case "REV"
                         wk.Rev = sarr(1)
                     Case "X-REDUCTION"
-                        wk.xReducation = sarr(1)
+                        wk.XReduction = sarr(1)
                     Case "X-HOBBY"
                         If wk.Version = "2.1" Then
-                            wk.xHobby = QP2SJIS(fncNote(sfile))
+                            wk.XHobby = QP2SJIS(fncNote(sfile))
                         Else
-                            wk.xHobby = fncNote(sfile)
+                            wk.XHobby = fncNote(sfile)
                         End If
                     Case "X-GNO"
-                        wk.xGno = sarr(1)
+                        wk.XGno = sarr(1)
                     Case "X-GN"
                         If sarr.Length > 2 Then wk.Categories = sarr(2)
 
                     Case "X-CONSTELLATION"
-                        wk.xConstellation = sarr(1)
+                        wk.XConstellation = sarr(1)
                     Case "X-BLOODTYPE"
-                        wk.xBloodtype = sarr(1)
+                        wk.XBloodtype = sarr(1)
                     Case "CLASS"
                         wk.vcClass = sarr(1)
                     Case "X-CLASS"
@@ -146,7 +146,7 @@ R100:
                         Dim strcol() As String
                         Dim lbl() As String
                         ' Parameters after SOUND go into Sound, and the first value field becomes
-                        ' SordString. Example: "SOUND;A;B:x;y" gives Sound = {A, B} and SordString =
+                        ' SortString. Example: "SOUND;A;B:x;y" gives Sound = {A, B} and SortString =
                         ' "x". This replaces any earlier SORT-STRING.
                         strcol = sfile.Split(New Char() {CChar(":")})
                         lbl = strcol(0).Split(New Char() {CChar(";")})
@@ -157,7 +157,7 @@ R100:
                             Next
                         End If
                         cols = strcol(1).Split(New Char() {CChar(";")})
-                        wk.SordString = cols(0)
+                        wk.SortString = cols(0)
                     Case "PHOTO"
                         Dim photoWk As New Text.StringBuilder
                         Dim xx() As String
@@ -207,7 +207,7 @@ R100:
 R150:
             End While
 R200:
-            rt = ReducationCheck(rt)
+            rt = ReductionCheck(rt)
             Return rt
         Finally
             ' An exception while reading still closes the file and gives the window back.
@@ -264,11 +264,11 @@ R100:
                             ercd = 2
                             GoTo R200
                         End If
-                        If wk.xGno <> "" Then
-                            groupNo = CInt(wk.xGno)
+                        If wk.XGno <> "" Then
+                            groupNo = CInt(wk.XGno)
                             GroupName(groupNo) = wk.Categories
                         Else
-                            wk.xGno = "0"
+                            wk.XGno = "0"
                             GroupName(0) = ""
                         End If
                         chkFlag = 0
@@ -288,7 +288,7 @@ R100:
                     Case "FN"
                         wk.FullName = sarr(1)
                     Case "SORT-STRING"
-                        wk.SordString = sarr(1)
+                        wk.SortString = sarr(1)
                     Case "NICKNAME"
                         wk.NickName = sarr(1)
                     Case "ORG"
@@ -339,22 +339,22 @@ R100:
                     Case "X-NO"
                         ' An empty X-NO is read as slot 0.
                         If sarr(1) = "" Then sarr(1) = "0"
-                        wk.xReducation = sarr(1)
+                        wk.XReduction = sarr(1)
                     Case "X-HOBBY"
                         If wk.Version = "2.1" Then
-                            wk.xHobby = QP2SJIS(fncNote(sfile))
+                            wk.XHobby = QP2SJIS(fncNote(sfile))
                         Else
-                            wk.xHobby = fncNote(sfile)
+                            wk.XHobby = fncNote(sfile)
                         End If
                     Case "X-GNO"
-                        wk.xGno = sarr(1)
+                        wk.XGno = sarr(1)
                     Case "X-GN"
                         If sarr.Length > 2 Then wk.Categories = sarr(2)
 
                     Case "X-CONSTELLATION"
-                        wk.xConstellation = sarr(1)
+                        wk.XConstellation = sarr(1)
                     Case "X-BLOODTYPE"
-                        wk.xBloodtype = sarr(1)
+                        wk.XBloodtype = sarr(1)
                     Case "CLASS"
                         wk.vcClass = sarr(1)
                     Case "X-CLASS"
@@ -375,7 +375,7 @@ R100:
                             Next
                         End If
                         cols = strcol(1).Split(New Char() {CChar(";")})
-                        wk.SordString = cols(0)
+                        wk.SortString = cols(0)
                     Case "PHOTO"
                         Dim photoWk As New Text.StringBuilder
                         Dim xx() As String
@@ -417,7 +417,7 @@ R100:
 R150:
             End While
 R200:
-            rt = ReducationCheck(rt)
+            rt = ReductionCheck(rt)
             Return rt
         Finally
             ' An exception while reading still closes the file and gives the window back.
@@ -433,7 +433,7 @@ R200:
     ''' changed, each taking the lowest free slot. Example: cards numbered 0, 1, blank, 3 and 700
     ''' get 0, 1, 2, 3 and 4.
     ''' </summary>
-    Private Function ReducationCheck(ByVal vcx As ArrayList) As ArrayList
+    Private Function ReductionCheck(ByVal vcx As ArrayList) As ArrayList
         Dim retvc As New ArrayList
         Dim candi As Integer = 0
         Dim cnt As Integer
@@ -444,8 +444,8 @@ R200:
         Next
 
         For Each vc In vcx
-            If vc.xReducation <> "" Then
-                Dim t As Integer = CInt(vc.xReducation)
+            If vc.XReduction <> "" Then
+                Dim t As Integer = CInt(vc.XReduction)
                 If t >= 500 Then
                     MsgBox(vc.Name & vbCrLf & "のメモリ番号が500を越えていますので、再設定します。")
                     Continue For
@@ -459,8 +459,8 @@ R200:
         ' is never restarted per card.
         For cnt = 0 To vcx.Count - 1
             vc = CType(vcx(cnt), strvCard)
-            If vc.xReducation = "" Then GoTo lbl_nonred
-            Dim t As Integer = CInt(vc.xReducation)
+            If vc.XReduction = "" Then GoTo lbl_nonred
+            Dim t As Integer = CInt(vc.XReduction)
             If t < 500 Then GoTo lbl_continue
 
             'Numbering assign!
@@ -475,7 +475,7 @@ R200:
             Loop
 
             'assign
-            vc.xReducation = CStr(candi)
+            vc.XReduction = CStr(candi)
             mem(candi) = True
 
 
@@ -488,7 +488,7 @@ lbl_nonred:
                     Return Nothing
                 End If
             Loop
-            vc.xReducation = CStr(candi)
+            vc.XReduction = CStr(candi)
             mem(candi) = True
 
 lbl_continue:
@@ -549,10 +549,10 @@ lbl_continue:
             Select Case Model
                 Case Models.DoCoMo
                     ModelInfo = Models.DoCoMo
-                    Vcds = ReadvCardD(Me.OpenFileDialog1.FileName, ercd)
+                    vcds = ReadvCardD(Me.OpenFileDialog1.FileName, ercd)
                 Case Models.au
                     ModelInfo = Models.au
-                    Vcds = ReadvCard(Me.OpenFileDialog1.FileName, ercd)
+                    vcds = ReadvCard(Me.OpenFileDialog1.FileName, ercd)
             End Select
             ' A misplaced BEGIN or END ends the read; the cards read before it are listed.
             If ercd <> 0 Then MsgBox("BEGINとENDの対応が正しくありません。" & vbCrLf & "その前までのデータを読み込みました。")
@@ -633,18 +633,18 @@ exitResult:
         If frm.ShowDialog() = DialogResult.OK Then
             ' This is the first card with no file loaded, so the list and the mode buttons are set
             ' up here.
-            If Vcds Is Nothing Then
-                Vcds = New ArrayList
+            If vcds Is Nothing Then
+                vcds = New ArrayList
                 Me.ToolBar1.Buttons.Item(frmMainButtons.KANA).Pushed = True
                 Me.ToolBar1.Buttons.Item(frmMainButtons.KANA).Enabled = False
                 Me.ToolBar1.Buttons.Item(frmMainButtons.NUMBER).Enabled = True
                 Me.ToolBar1.Buttons.Item(frmMainButtons.GROUP).Enabled = True
             End If
-            Vcds.Add(frm.vCard)
+            vcds.Add(frm.vCard)
 
             Dim wk As strvCard = frm.vCard
             ' The new card's number is marked as taken so the next card will not get it.
-            mems(CInt(wk.xReducation)) = True
+            mems(CInt(wk.XReduction)) = True
 
             ChangeDispMode(wk)
             Me.mnuSave.Enabled = True

@@ -63,7 +63,7 @@ Partial Public Class vce
         GC.Collect()
     End Sub
 
-    Private Sub cve_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub vce_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Dim hmss() As String
         Dim i As Integer
 
@@ -159,10 +159,10 @@ Partial Public Class vce
 
             For i = 0 To ListView1.SelectedIndices.Count - 1
                 ' Each selected row is matched to a card by comparing its first column text with
-                ' XReducation. Scanning backward removes only the last matching card, so cards
+                ' XReduction. Scanning backward removes only the last matching card, so cards
                 ' sharing a value lose one entry per selected row.
                 For j = vcds.Count - 1 To 0 Step -1
-                    If vcds(j).XReducation = ListView1.SelectedItems(i).SubItems(0).Text Then
+                    If vcds(j).XReduction = ListView1.SelectedItems(i).SubItems(0).Text Then
                         vcds.RemoveAt(j)
                         Exit For
                     End If
@@ -179,20 +179,20 @@ Partial Public Class vce
             Dim sel As String = ListView1.SelectedItems.Item(0).SubItems(0).Text
 
             For i = 0 To vcds.Count - 1
-                If vcds(i).XReducation = sel Then Exit For
+                If vcds(i).XReduction = sel Then Exit For
             Next
 
             ' Form2 receives the mems array itself, not a copy, so any flags it changes stay
             ' changed here.
-            Dim CalBuff As New Form2(vcds(i), mems)
+            Dim frm As New Form2(vcds(i), mems)
 
-            If CalBuff.ShowDialog() = Windows.Forms.DialogResult.OK Then
-                vcds(i) = CalBuff.vCard
+            If frm.ShowDialog() = Windows.Forms.DialogResult.OK Then
+                vcds(i) = frm.vCard
                 subGroupNameSync()
                 ListDisp()
                 EditFlag = True
             End If
-            CalBuff = Nothing
+            frm = Nothing
 
             ' After the dialog closes, a collection is forced and the temporary photo file is
             ' deleted. A delete failure is only shown and does not undo the edit.
@@ -304,7 +304,7 @@ Partial Public Class vce
             PrintLine(fno, "N:" & scard.Name & ";;;;")
             PrintLine(fno, "FN:" & scard.FullName)
             '2.1のSOUND;X-IRMC-N属性をSORT-STRING属性に変更
-            PrintLine(fno, "SORT-STRING:" & scard.SordString)
+            PrintLine(fno, "SORT-STRING:" & scard.SortString)
 
             If Not scard.Tel Is Nothing Then
                 Dim Tels As strTel
@@ -352,7 +352,7 @@ Partial Public Class vce
             If Not scard.XConstellation Is Nothing Then If scard.XConstellation <> "" Then PrintLine(fno, "X-CONSTELLATION:" & scard.XConstellation)
             If Not scard.XHobby Is Nothing Then If scard.XHobby <> "" Then PrintLine(fno, "X-HOBBY:" & Replace(scard.XHobby, vbCrLf, "\N"))
             If Not scard.Note Is Nothing Then If scard.Note <> "" Then PrintLine(fno, "NOTE:" & Replace(scard.Note, vbCrLf, "\N"))
-            If Not scard.XReducation Is Nothing Then If scard.XReducation <> "" Then PrintLine(fno, "X-REDUCTION:" & scard.XReducation)
+            If Not scard.XReduction Is Nothing Then If scard.XReduction <> "" Then PrintLine(fno, "X-REDUCTION:" & scard.XReduction)
             If Not scard.XGno Is Nothing Then If scard.XGno <> "" Then PrintLine(fno, "X-GNO:" & scard.XGno)
             If Not scard.Geo Is Nothing Then If scard.Geo <> "" Then PrintLine(fno, "GEO:" & scard.Geo)
             'DCMで新規追加されたCATEGORIES属性
@@ -469,7 +469,7 @@ Partial Public Class vce
         csf = Nothing
     End Sub
 
-    Private Sub cve_Closing(ByVal sender As Object, ByVal e As CancelEventArgs) Handles Me.Closing
+    Private Sub vce_Closing(ByVal sender As Object, ByVal e As CancelEventArgs) Handles Me.Closing
         If EditFlag Then
             ' Answering No cancels the close. The temporary map file is deleted only when the form
             ' really closes, and errors are ignored, such as when the file was never made.
@@ -489,7 +489,7 @@ Partial Public Class vce
         End Try
     End Sub
 
-    Private Sub mnuABout_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuABout.Click
+    Private Sub mnuAbout_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuAbout.Click
         Dim cam As New frmAboutMe
         cam.ShowDialog()
         cam = Nothing
@@ -551,7 +551,7 @@ Partial Public Class vce
             ' quoted-printable. No FN line is written.
             PrintLine(fno, "N;CHARSET=SHIFT_JIS:" & scard.Name & ";;;;")
             ' The reading goes out as SOUND;X-IRMC-N here, where the 3.0 save uses SORT-STRING.
-            PrintLine(fno, "SOUND;X-IRMC-N;CHARSET=SHIFT_JIS:" & scard.SordString)
+            PrintLine(fno, "SOUND;X-IRMC-N;CHARSET=SHIFT_JIS:" & scard.SortString)
 
             If Not scard.Tel Is Nothing Then
                 Dim Tels As strTel

@@ -29,12 +29,12 @@ Partial Public Class vce
             ' start fails the Int32 conversion.
             Dim s() As String = TabControl1.SelectedTab.Text.Split(" "c)
             Dim Gn As Int32 = s(0)
-            f.GroupeName = GroupName(Gn)
-            f.GroupeNumber = Gn
+            f.GroupName = GroupName(Gn)
+            f.GroupNumber = Gn
             If f.ShowDialog() = DialogResult.OK Then
-                TabControl1.SelectedTab.Text = f.GroupeNumber + " " + f.GroupeName
+                TabControl1.SelectedTab.Text = f.GroupNumber + " " + f.GroupName
                 ' The new name reaches GroupName and the Categories of every card, as after an edit.
-                GroupName(Gn) = f.GroupeName
+                GroupName(Gn) = f.GroupName
                 subGroupNameSync()
                 ListDisp()
             End If
@@ -64,7 +64,7 @@ Partial Public Class vce
     Private Sub mnuMemRenum_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuMemRenum.Click
         vcds = MemRenum(vcds)
         ' The slot table is rebuilt from the new numbers, so a card added next gets a free one.
-        ReducationCheck(vcds)
+        ReductionCheck(vcds)
         EditFlag = True
         ' The list is cleared so ChangeDispMode rebuilds it from the renumbered data.
         ListView1.Items.Clear()
@@ -174,10 +174,10 @@ Partial Public Class vce
                 sline(cnt) = ""
             Next cnt
 
-            sline(0) = cl.XReducation
+            sline(0) = cl.XReduction
             sline(1) = CSVText(cl.Name)
             sline(2) = CSVText(cl.FullName)
-            sline(3) = CSVText(cl.SordString)
+            sline(3) = CSVText(cl.SortString)
             If cl.Org IsNot Nothing Then
 
                 ' One organisation value fills only column 4. Two or more fill columns 4 and 5.

@@ -15,7 +15,7 @@ Partial Public Class vce
         Dim oneline As String
         Dim linev() As String
         Dim valv() As String
-        Dim reducation As String
+        Dim reduction As String
         Dim indx As Integer
         Dim tmpvCard As strvCard
         Dim vcs As ArrayList
@@ -49,7 +49,7 @@ Partial Public Class vce
             ' cvz(i) is the CSV column for card field i, or -1 when the field was not mapped.
             ' Every block below skips unmapped fields and rows too short to reach the mapped
             ' column, so short rows never throw.
-            Dim cvz() As Integer = conv.indexs
+            Dim cvz() As Integer = conv.indexes
             Dim x As Integer = 0
             ' Once the mapping is accepted, ercd stays 0 even when a bad row later makes the
             ' function return Nothing. Callers must test the result for Nothing rather than rely
@@ -72,21 +72,21 @@ Partial Public Class vce
                     ' Quotes are stripped before spaces, so "12" with quotes becomes 12. A value
                     ' with a space before its opening quote keeps the quotes, because
                     ' Trim(Chr(&H22)) only removes quotes at the very ends.
-                    reducation = valv(cvz(0)).Trim(Chr(&H22)).Trim()
+                    reduction = valv(cvz(0)).Trim(Chr(&H22)).Trim()
                     Try
-                        ' CInt rejects non-numeric memory numbers. The stored XReducation is the
-                        ' trimmed text, not the converted number; ReducationCheck marks the slots.
+                        ' CInt rejects non-numeric memory numbers. The stored XReduction is the
+                        ' trimmed text, not the converted number; ReductionCheck marks the slots.
                         ' One bad row aborts the whole import.
-                        indx = CInt(reducation)
+                        indx = CInt(reduction)
                     Catch ex As Exception
-                        MsgBox(reducation & vbCrLf & "レコード" & cnt & _
+                        MsgBox(reduction & vbCrLf & "レコード" & cnt & _
                             "のX-REDUCATIO(メモリ番号)が数値ではありません。" & _
                             "CSVファイルを調べてください。")
                         FileClose(csvfn)
                         subAllRestore()
                         Return Nothing
                     End Try
-                    tmpvCard.XReducation = reducation
+                    tmpvCard.XReduction = reduction
                 End If
 
                 If (cvz(1) > -1) AndAlso (cvz(1) <= valv.Length - 1) Then
@@ -98,7 +98,7 @@ Partial Public Class vce
                 End If
 
                 If (cvz(3) > -1) AndAlso (cvz(3) <= valv.Length - 1) Then
-                    tmpvCard.SordString = valv(cvz(3)).Trim(Chr(&H22)).Trim()
+                    tmpvCard.SortString = valv(cvz(3)).Trim(Chr(&H22)).Trim()
                 End If
 
                 If (cvz(4) > -1) AndAlso (cvz(4) <= valv.Length - 1) Then
@@ -401,7 +401,7 @@ Partial Public Class vce
                 MsgBox("同一グループ番号に複数のグループ名が割り振られていました。" & vbCrLf & "後から出てきた名前に統一しました。")
             End If
 
-            vcs = ReducationCheck(vcs)
+            vcs = ReductionCheck(vcs)
 
             subAllRestore()
 

@@ -51,7 +51,7 @@ Partial Public Class vce
     Friend WithEvents cmnuEdit As System.Windows.Forms.MenuItem
     Friend WithEvents HelpProvider1 As System.Windows.Forms.HelpProvider
     Friend WithEvents mnuSet As System.Windows.Forms.MenuItem
-    Friend WithEvents mnuABout As System.Windows.Forms.MenuItem
+    Friend WithEvents mnuAbout As System.Windows.Forms.MenuItem
     Friend WithEvents mnuVer21 As System.Windows.Forms.MenuItem
     Friend WithEvents MenuItem3 As System.Windows.Forms.MenuItem
     Friend WithEvents TabControl1 As System.Windows.Forms.TabControl
@@ -70,7 +70,7 @@ Partial Public Class vce
     Friend WithEvents mnuMemRenum As System.Windows.Forms.MenuItem
     Friend WithEvents MenuItem4 As System.Windows.Forms.MenuItem
     Friend WithEvents mnuCSVOut As System.Windows.Forms.MenuItem
-    Friend WithEvents mnuInPort As System.Windows.Forms.MenuItem
+    Friend WithEvents mnuImport As System.Windows.Forms.MenuItem
     Friend WithEvents mnuCSVIn As System.Windows.Forms.MenuItem
     Friend WithEvents MenuItem7 As System.Windows.Forms.MenuItem
     Friend WithEvents mnuCSVOutE As System.Windows.Forms.MenuItem

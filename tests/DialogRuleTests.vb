@@ -150,7 +150,7 @@ Public Class DialogRuleTests
                              End Sub)
             f.cmnuEdit.PerformClick()
             Done()
-            Dim card As strvCard = vcds.Cast(Of strvCard).Single(Function(c) c.XReducation = "2")
+            Dim card As strvCard = vcds.Cast(Of strvCard).Single(Function(c) c.XReduction = "2")
             Assert.Equal("first line\Nsecond line", card.Note)
             Assert.Equal(";東京都港区\N芝公園4-2\N2F;;;;;", card.Address(0).Item)
         Finally

@@ -44,7 +44,7 @@ Public Class EditTests
                                      d.txtTEL1.Text, d.combTELTYPE1.Text, d.rdoTEL1.Checked, d.txtEMAIL1.Text, d.combEMAILTYPE1.Text,
                                      d.txtADDRESS.Text, d.combADRTYPE.Text, d.txtURL.Text, d.txtBYEAR.Text & d.txtBMONTH.Text & d.txtBDAY.Text,
                                      d.cmbSTAR.SelectedIndex, d.cmbBLOODTYPE.Text, d.txtMEMO.Text, d.txtHOKUI.Text, d.txtTOUKEI.Text,
-                                     d.lblMAP.Text, d.chkSeacret.Checked, d.txtREV.Text, d.PictureBox1.Image.Size})
+                                     d.lblMAP.Text, d.chkSecret.Checked, d.txtREV.Text, d.PictureBox1.Image.Size})
                                  d.txtTEL1.Text = "08099998888"
                                  d.cmdOK.PerformClick()
                              End Sub)

@@ -9,7 +9,7 @@ Public Class ListTests
             SelectRows(f, "2", "7")
             Assert.True(f.mnuDelete.Enabled)
             f.mnuDelete.PerformClick()
-            Assert.Equal({"5"}, vcds.Cast(Of strvCard).Select(Function(c) c.XReducation).ToArray())
+            Assert.Equal({"5"}, vcds.Cast(Of strvCard).Select(Function(c) c.XReduction).ToArray())
             Assert.Empty(Rows(f))
             Done()
         Finally
@@ -23,7 +23,7 @@ Public Class ListTests
         Try
             f.mnuMemRenum.PerformClick()
             Assert.Equal({"0|n2", "1|n3", "2|n5", "3|n7", "4|n9"},
-                         vcds.Cast(Of strvCard).Select(Function(c) c.XReducation & "|" & c.Name).ToArray())
+                         vcds.Cast(Of strvCard).Select(Function(c) c.XReduction & "|" & c.Name).ToArray())
             Assert.Equal("0|0|n2|ｱ||", Rows(f)(0))
             ' 終了 asks before the renumbering is dropped.
             Dim shown As New List(Of String)

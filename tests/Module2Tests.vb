@@ -44,9 +44,9 @@ Public Class Module2Tests
     Sub Base64FileRoundTrip()
         Dim src As String = Path.Combine(NewFolder(), "a.bin")
         File.WriteAllBytes(src, {0, 1, 2, 255})
-        Assert.Equal("AAEC/w==", Base64Encord(src))
-        Dim back As String = Base64Decord("AAEC" & vbCrLf & " /w==")
+        Assert.Equal("AAEC/w==", Base64Encode(src))
+        Dim back As String = Base64Decode("AAEC" & vbCrLf & " /w==")
         Assert.Equal(New Byte() {0, 1, 2, 255}, File.ReadAllBytes(back))
-        Assert.Throws(Of FormatException)(Sub() Base64Decord("#"))
+        Assert.Throws(Of FormatException)(Sub() Base64Decode("#"))
     End Sub
 End Class

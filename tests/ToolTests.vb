@@ -66,7 +66,7 @@ Public Class ToolTests
                                       shown = a.lblProduct.Text & " " & a.lblVersion.Text
                                       a.cmdOK.PerformClick()
                                   End Sub)
-            f.mnuABout.PerformClick()
+            f.mnuAbout.PerformClick()
             Done()
             Assert.Equal("vce Ver 1.0b", shown)
         Finally

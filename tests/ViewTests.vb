@@ -40,8 +40,8 @@ Public Class ViewTests
 
     Private Function Card(ByVal reading As String, ByVal number As String, ByVal group As String) As strvCard
         Dim c As New strvCard
-        c.SordString = reading
-        c.XReducation = number
+        c.SortString = reading
+        c.XReduction = number
         c.XGno = group
         Return c
     End Function
@@ -50,8 +50,8 @@ Public Class ViewTests
     Sub TheComparersOrderByReadingOrNumber()
         Dim cards As New ArrayList From {Card("ｶ", "10", "2"), Card("ｱ", "3", "10"), Card("ｶ", "9", "2"), Card("ｶﾞ", "1", "0")}
         cards.Sort(New CompstrvCard)
-        Assert.Equal({"3", "9", "10", "1"}, cards.Cast(Of strvCard).Select(Function(c) c.XReducation).ToArray())
+        Assert.Equal({"3", "9", "10", "1"}, cards.Cast(Of strvCard).Select(Function(c) c.XReduction).ToArray())
         cards.Sort(New CompstrvCardGroup)
-        Assert.Equal({"1", "3", "9", "10"}, cards.Cast(Of strvCard).Select(Function(c) c.XReducation).ToArray())
+        Assert.Equal({"1", "3", "9", "10"}, cards.Cast(Of strvCard).Select(Function(c) c.XReduction).ToArray())
     End Sub
 End Class
