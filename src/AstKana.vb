@@ -87,11 +87,4 @@ Namespace Assistor.Tool
         End Function
     End Class
 
-    ''' <summary>
-    ''' Visual Basic の ControlChars にない空白文字。
-    ''' </summary>
-    Public NotInheritable Class ControlChars
-        Public Const Space As Char = " "c
-    End Class
-
 End Namespace

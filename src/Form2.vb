@@ -333,7 +333,7 @@ Public Class Form2
                 Dim Tmp() As String
                 ' The ADR value is semicolon separated. Only the second field (index 1) is shown,
                 ' which is where cmdOK_Click writes the text.
-                Tmp = vcd.Address(0).Item.Split(CChar(";"))
+                Tmp = vcd.Address(0).Item.Split(";"c)
                 If Tmp.Length > 0 Then
                     Dim Tmp2() As String
                     ' "\N" is the escaped line break, and CompareMethod.Text also matches "\n".
@@ -455,11 +455,11 @@ Public Class Form2
                 Dim s() As String
                 ' GEO is read by position (datum, unit, lat, lon), each as key=value; the keys
                 ' themselves are not checked.
-                Dim s2() As String = vcd.Geo.Split(CChar("&"))
-                Dim lath As String = s2(2).Split(CChar("="))(1)
-                Dim lonh As String = s2(3).Split(CChar("="))(1)
-                Dim datum As String = s2(0).Split(CChar("="))(1)
-                Dim unit As String = s2(1).Split(CChar("="))(1)
+                Dim s2() As String = vcd.Geo.Split("&"c)
+                Dim lath As String = s2(2).Split("="c)(1)
+                Dim lonh As String = s2(3).Split("="c)(1)
+                Dim datum As String = s2(0).Split("="c)(1)
+                Dim unit As String = s2(1).Split("="c)(1)
                 Dim ido(3), keido(3) As Integer
                 ' unit "1" holds decimal degrees, split here into degrees, minutes, seconds and
                 ' hundredths of a second. Example: 135.75 gives 135, 45, 0, 0.
@@ -480,8 +480,8 @@ Public Class Form2
                 Else
                     ' Otherwise the value is dotted d.m.s.hundredths with a leading "+", as
                     ' cmdOK_Click writes it; all four parts are required.
-                    s = lath.Trim("+"c).Split(CChar("."))
-                    s2 = lonh.Trim("+"c).Split(CChar("."))
+                    s = lath.Trim("+"c).Split("."c)
+                    s2 = lonh.Trim("+"c).Split("."c)
                     For i = 0 To 3
                         ido(i) = CInt(s(i))
                         keido(i) = CInt(s2(i))
@@ -606,20 +606,20 @@ Public Class Form2
     End Sub
 
     Private Sub txtBYEAR_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles txtBYEAR.KeyPress
-        ' Only digits and backspace (Chr(8)) pass; other keys are swallowed by setting Handled.
-        If (e.KeyChar < "0"c Or "9"c < e.KeyChar) And (e.KeyChar <> CChar(Chr(8))) Then
+        ' Only digits and backspace pass; other keys are swallowed by setting Handled.
+        If (e.KeyChar < "0"c Or "9"c < e.KeyChar) And (e.KeyChar <> ControlChars.Back) Then
             e.Handled = True
         End If
     End Sub
 
     Private Sub txtBMONTH_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles txtBMONTH.KeyPress
-        If (e.KeyChar < "0"c Or "9"c < e.KeyChar) And (e.KeyChar <> CChar(Chr(8))) Then
+        If (e.KeyChar < "0"c Or "9"c < e.KeyChar) And (e.KeyChar <> ControlChars.Back) Then
             e.Handled = True
         End If
     End Sub
 
     Private Sub txtBDAY_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles txtBDAY.KeyPress
-        If (e.KeyChar < "0"c Or "9"c < e.KeyChar) And (e.KeyChar <> CChar(Chr(8))) Then
+        If (e.KeyChar < "0"c Or "9"c < e.KeyChar) And (e.KeyChar <> ControlChars.Back) Then
             e.Handled = True
         End If
     End Sub
@@ -695,13 +695,13 @@ Public Class Form2
 
     Private Sub txtHOKUI_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles txtHOKUI.KeyPress
         ' Coordinates also accept "." as the separator of the d.m.s.hundredths form.
-        If (e.KeyChar < "0"c Or "9"c < e.KeyChar) And (e.KeyChar <> CChar(Chr(8))) And (e.KeyChar <> "."c) Then
+        If (e.KeyChar < "0"c Or "9"c < e.KeyChar) And (e.KeyChar <> ControlChars.Back) And (e.KeyChar <> "."c) Then
             e.Handled = True
         End If
     End Sub
 
     Private Sub txtTOUKEI_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles txtTOUKEI.KeyPress
-        If (e.KeyChar < "0"c Or "9"c < e.KeyChar) And (e.KeyChar <> CChar(Chr(8))) And (e.KeyChar <> "."c) Then
+        If (e.KeyChar < "0"c Or "9"c < e.KeyChar) And (e.KeyChar <> ControlChars.Back) And (e.KeyChar <> "."c) Then
             e.Handled = True
         End If
     End Sub
@@ -756,9 +756,9 @@ Public Class Form2
                 If Me.txtADDRESS.Text <> "" Then
                     Dim sb As New System.Text.StringBuilder
                     sb.Append("url=")
-                    sb.Append(ControlChars.Space)
+                    sb.Append(" "c)
                     sb.Append(Me.txtADDRESS.Text)
-                    sb.Append(ControlChars.Space)
+                    sb.Append(" "c)
 
                     PrintLine(fp, sb.ToString)
                 End If
@@ -996,7 +996,7 @@ Public Class Form2
     ''' </summary>
     Private Sub cmdOK_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdOK.Click
 
-        If CStr(txtFURIKANA.Text) = "" Then
+        If txtFURIKANA.Text = "" Then
             MsgBox("「ヨミ」を入力してください。")
             Exit Sub
         Else
@@ -1380,12 +1380,12 @@ Public Class Form2
         'リビジョン作成
         ' REV is written in UTC, as its "Z" says.
         Dim s1 As String = CStr(Now.ToUniversalTime)
-        Dim s3() As String = s1.Split(CChar(" "))
+        Dim s3() As String = s1.Split(" "c)
         Dim s4() As String
         vCard.Rev = s1.Substring(0, 4) & s1.Substring(5, 2) & s1.Substring(8, 2) & "T"
         Dim s2(2) As String
         If s3.Length > 1 Then
-            s4 = s3(1).Split(CChar(":"))
+            s4 = s3(1).Split(":"c)
             Try
                 If s4(0).Length = 1 Then
                     s2(0) = "0" & s4(0)
@@ -1431,7 +1431,7 @@ Public Class Form2
     ''' and joined with "\N".
     ''' </summary>
     Private Function EscapedLines(ByVal text As String) As String
-        Return Join(Split(Replace(text, vbCrLf, vbLf).Trim(CChar(Chr(10))), vbLf), "\N")
+        Return Join(Split(Replace(text, vbCrLf, vbLf).Trim(ControlChars.Lf), vbLf), "\N")
     End Function
 
     ''' <summary>

@@ -107,7 +107,7 @@ Partial Public Class vce
 
         ' Tab text has the form "N name", as ChangeGROUP writes it, so the group number is the
         ' part before the first space. gn is a tab index, not a group number.
-        Dim strr() As String = CType(TabControl1.TabPages(gn).Text, String).Split(" "c)
+        Dim strr() As String = TabControl1.TabPages(gn).Text.Split(" "c)
         Dim grpno As Integer = CInt(strr(0))
         For Each card As strvCard In vcdstmp
             If card.XGno <> "" AndAlso CInt(card.XGno) = grpno Then

@@ -75,7 +75,7 @@ R100:
                     Case "N"
                         ' "N:" has no parameters, so the value is sarr(1). With one parameter
                         ' ("N;x:value") it is sarr(2), and it also fills FullName.
-                        If CStr(sfile(1)) = ":" Then
+                        If sfile(1) = ":"c Then
                             wk.Name = sarr(1)
                         Else
                             wk.Name = sarr(2)
@@ -148,15 +148,15 @@ R100:
                         ' Parameters after SOUND go into Sound, and the first value field becomes
                         ' SortString. Example: "SOUND;A;B:x;y" gives Sound = {A, B} and SortString =
                         ' "x". This replaces any earlier SORT-STRING.
-                        strcol = sfile.Split(New Char() {CChar(":")})
-                        lbl = strcol(0).Split(New Char() {CChar(";")})
+                        strcol = sfile.Split(New Char() {":"c})
+                        lbl = strcol(0).Split(New Char() {";"c})
                         If lbl.Length > 1 Then
                             ReDim wk.Sound(lbl.Length - 2)
                             For i = 1 To lbl.Length - 1
                                 wk.Sound(i - 1) = lbl(i)
                             Next
                         End If
-                        cols = strcol(1).Split(New Char() {CChar(";")})
+                        cols = strcol(1).Split(New Char() {";"c})
                         wk.SortString = cols(0)
                     Case "PHOTO"
                         Dim photoWk As New Text.StringBuilder
@@ -164,7 +164,7 @@ R100:
                         Dim fstFlg As Boolean = False
 
                         wk.Photo = sfile
-                        xx = sfile.Split(New Char() {CChar(":")})
+                        xx = sfile.Split(New Char() {":"c})
                         If xx.Length > 1 Then
                             photoWk.Append(xx(1))
                         End If
@@ -173,8 +173,8 @@ R100:
                             addPhotoData = LineInput(fno)
                             ' Blank lines inside the photo data are skipped. Lines starting with a
                             ' space continue the folded value.
-                            If CStr(addPhotoData) = "" Then
-                            ElseIf CStr(addPhotoData(0)) = " " Then
+                            If addPhotoData = "" Then
+                            ElseIf addPhotoData(0) = " "c Then
                                 ' The first continuation line is appended straight after the value
                                 ' from the PHOTO line. Later ones are joined with CrLf and keep their
                                 ' leading space.
@@ -279,7 +279,7 @@ R100:
                     Case "PRODID"
                         wk.ProductId = sarr(1)
                     Case "N"
-                        If CStr(sfile(1)) = ":" Then
+                        If sfile(1) = ":"c Then
                             wk.Name = sarr(1)
                         Else
                             wk.Name = sarr(2)
@@ -316,16 +316,16 @@ R100:
                             ' Version 2.1 quoted-printable notes end a line with "=" when the value
                             ' goes on. The "=" is dropped and the next line is joined, until a line
                             ' without it. Example: "…:AB=" then "CD" gives "…:ABCD".
-                            If CStr(sfile.Substring(sfile.Length - 1)) = "=" Then
+                            If sfile.Substring(sfile.Length - 1) = "=" Then
                                 sfile = sfile.Substring(0, sfile.Length - 1)
                                 While Not EOF(fno)
                                     Dim sPhoneData As String
                                     sPhoneData = LineInput(fno)
-                                    If sPhoneData <> "" AndAlso CStr(sPhoneData.Substring(sPhoneData.Length - 1)) = "=" Then
+                                    If sPhoneData <> "" AndAlso sPhoneData.Substring(sPhoneData.Length - 1) = "=" Then
                                         sPhoneData = sPhoneData.Substring(0, sPhoneData.Length - 1)
-                                        sfile = CStr(sfile & sPhoneData)
+                                        sfile = sfile & sPhoneData
                                     Else
-                                        sfile = CStr(sfile & sPhoneData)
+                                        sfile = sfile & sPhoneData
                                         Exit While
                                     End If
                                 End While
@@ -366,15 +366,15 @@ R100:
                     Case "SOUND"
                         Dim strcol() As String
                         Dim lbl() As String
-                        strcol = sfile.Split(New Char() {CChar(":")})
-                        lbl = strcol(0).Split(New Char() {CChar(";")})
+                        strcol = sfile.Split(New Char() {":"c})
+                        lbl = strcol(0).Split(New Char() {";"c})
                         If lbl.Length > 1 Then
                             ReDim wk.Sound(lbl.Length - 2)
                             For i = 1 To lbl.Length - 1
                                 wk.Sound(i - 1) = lbl(i)
                             Next
                         End If
-                        cols = strcol(1).Split(New Char() {CChar(";")})
+                        cols = strcol(1).Split(New Char() {";"c})
                         wk.SortString = cols(0)
                     Case "PHOTO"
                         Dim photoWk As New Text.StringBuilder
@@ -382,15 +382,15 @@ R100:
                         Dim fstFlg As Boolean = False
 
                         wk.Photo = sfile
-                        xx = sfile.Split(New Char() {CChar(":")})
+                        xx = sfile.Split(New Char() {":"c})
                         If xx.Length > 1 Then
                             photoWk.Append(xx(1))
                         End If
                         While Not EOF(fno)
                             Dim addPhotoData As String
                             addPhotoData = LineInput(fno)
-                            If CStr(addPhotoData) = "" Then
-                            ElseIf CStr(addPhotoData(0)) = " " Then
+                            If addPhotoData = "" Then
+                            ElseIf addPhotoData(0) = " "c Then
                                 If fstFlg Then
                                     photoWk.Append(vbCrLf)
                                 Else

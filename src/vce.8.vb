@@ -71,8 +71,8 @@ Partial Public Class vce
                 If (cvz(0) > -1) AndAlso (cvz(0) <= valv.Length - 1) Then
                     ' Quotes are stripped before spaces, so "12" with quotes becomes 12. A value
                     ' with a space before its opening quote keeps the quotes, because
-                    ' Trim(Chr(&H22)) only removes quotes at the very ends.
-                    reduction = valv(cvz(0)).Trim(Chr(&H22)).Trim()
+                    ' Trim(ControlChars.Quote) only removes quotes at the very ends.
+                    reduction = valv(cvz(0)).Trim(ControlChars.Quote).Trim()
                     Try
                         ' CInt rejects non-numeric memory numbers. The stored XReduction is the
                         ' trimmed text, not the converted number; ReductionCheck marks the slots.
@@ -90,50 +90,50 @@ Partial Public Class vce
                 End If
 
                 If (cvz(1) > -1) AndAlso (cvz(1) <= valv.Length - 1) Then
-                    tmpvCard.Name = valv(cvz(1)).Trim(Chr(&H22)).Trim()
+                    tmpvCard.Name = valv(cvz(1)).Trim(ControlChars.Quote).Trim()
                 End If
 
                 If (cvz(2) > -1) AndAlso (cvz(2) <= valv.Length - 1) Then
-                    tmpvCard.FullName = valv(cvz(2)).Trim(Chr(&H22)).Trim()
+                    tmpvCard.FullName = valv(cvz(2)).Trim(ControlChars.Quote).Trim()
                 End If
 
                 If (cvz(3) > -1) AndAlso (cvz(3) <= valv.Length - 1) Then
-                    tmpvCard.SortString = valv(cvz(3)).Trim(Chr(&H22)).Trim()
+                    tmpvCard.SortString = valv(cvz(3)).Trim(ControlChars.Quote).Trim()
                 End If
 
                 If (cvz(4) > -1) AndAlso (cvz(4) <= valv.Length - 1) Then
                     ' Org(0) is created first and Org(1) is added with Preserve. If only column 5
                     ' is mapped, Org(0) stays Nothing.
                     ReDim tmpvCard.Org(0)
-                    tmpvCard.Org(0) = valv(cvz(4)).Trim(Chr(&H22)).Trim()
+                    tmpvCard.Org(0) = valv(cvz(4)).Trim(ControlChars.Quote).Trim()
                 End If
 
                 If (cvz(5) > -1) AndAlso (cvz(5) <= valv.Length - 1) Then
                     ReDim Preserve tmpvCard.Org(1)
-                    tmpvCard.Org(1) = valv(cvz(5)).Trim(Chr(&H22)).Trim()
+                    tmpvCard.Org(1) = valv(cvz(5)).Trim(ControlChars.Quote).Trim()
                 End If
 
                 If (cvz(6) > -1) AndAlso (cvz(6) <= valv.Length - 1) Then
-                    tmpvCard.Title = valv(cvz(6)).Trim(Chr(&H22)).Trim()
+                    tmpvCard.Title = valv(cvz(6)).Trim(ControlChars.Quote).Trim()
                 End If
 
                 If (cvz(7) > -1) AndAlso (cvz(7) <= valv.Length - 1) Then
                     ' "=" is trimmed before the quotes, so a cell written as ="090" comes out as
                     ' 090 with its leading zero kept.
-                    If valv(cvz(7)).Trim("=").Trim(Chr(&H22)).Trim() <> "" Then
+                    If valv(cvz(7)).Trim("=").Trim(ControlChars.Quote).Trim() <> "" Then
                         ReDim tmpvCard.Tel(0)
-                        tmpvCard.Tel(0).Item = valv(cvz(7)).Trim("=").Trim(Chr(&H22)).Trim
+                        tmpvCard.Tel(0).Item = valv(cvz(7)).Trim("=").Trim(ControlChars.Quote).Trim
                         If (cvz(8) > -1) AndAlso (cvz(8) <= valv.Length - 1) Then
-                            If valv(cvz(8)).Trim(Chr(&H22)).Trim() <> "" Then
+                            If valv(cvz(8)).Trim(ControlChars.Quote).Trim() <> "" Then
                                 tmpvCard.Tel(0).Types = _
-                                    valv(cvz(8)).Trim(Chr(&H22)).Trim().Split(";")
+                                    valv(cvz(8)).Trim(ControlChars.Quote).Trim().Split(";")
                             End If
                         End If
                     End If
                 End If
 
                 If (cvz(9) > -1) AndAlso (cvz(9) <= valv.Length - 1) Then
-                    If valv(cvz(9)).Trim("=").Trim(Chr(&H22)).Trim() <> "" Then
+                    If valv(cvz(9)).Trim("=").Trim(ControlChars.Quote).Trim() <> "" Then
                         If tmpvCard.Tel Is Nothing Then
                             ReDim tmpvCard.Tel(0)
                         Else
@@ -142,151 +142,151 @@ Partial Public Class vce
                             ReDim Preserve tmpvCard.Tel(tmpvCard.Tel.Length)
                         End If
                         tmpvCard.Tel(tmpvCard.Tel.Length - 1).Item = _
-                            valv(cvz(9)).Trim("=").Trim(Chr(&H22)).Trim
+                            valv(cvz(9)).Trim("=").Trim(ControlChars.Quote).Trim
                         If (cvz(10) > -1) AndAlso (cvz(10) <= valv.Length - 1) Then
-                            If valv(cvz(10)).Trim(Chr(&H22)).Trim() <> "" Then
+                            If valv(cvz(10)).Trim(ControlChars.Quote).Trim() <> "" Then
                                 tmpvCard.Tel(tmpvCard.Tel.Length - 1).Types = _
-                                    valv(cvz(10)).Trim(Chr(&H22)).Trim().Split(";")
+                                    valv(cvz(10)).Trim(ControlChars.Quote).Trim().Split(";")
                             End If
                         End If
                     End If
                 End If
 
                 If (cvz(11) > -1) AndAlso (cvz(11) <= valv.Length - 1) Then
-                    If valv(cvz(11)).Trim("=").Trim(Chr(&H22)).Trim() <> "" Then
+                    If valv(cvz(11)).Trim("=").Trim(ControlChars.Quote).Trim() <> "" Then
                         If tmpvCard.Tel Is Nothing Then
                             ReDim tmpvCard.Tel(0)
                         Else
                             ReDim Preserve tmpvCard.Tel(tmpvCard.Tel.Length)
                         End If
                         tmpvCard.Tel(tmpvCard.Tel.Length - 1).Item = _
-                            valv(cvz(11)).Trim("=").Trim(Chr(&H22)).Trim
+                            valv(cvz(11)).Trim("=").Trim(ControlChars.Quote).Trim
                         If (cvz(12) > -1) AndAlso (cvz(12) <= valv.Length - 1) Then
-                            If valv(cvz(12)).Trim(Chr(&H22)).Trim() <> "" Then
+                            If valv(cvz(12)).Trim(ControlChars.Quote).Trim() <> "" Then
                                 tmpvCard.Tel(tmpvCard.Tel.Length - 1).Types = _
-                                    valv(cvz(12)).Trim(Chr(&H22)).Trim().Split(";")
+                                    valv(cvz(12)).Trim(ControlChars.Quote).Trim().Split(";")
                             End If
                         End If
                     End If
                 End If
 
                 If (cvz(13) > -1) AndAlso (cvz(13) <= valv.Length - 1) Then
-                    If valv(cvz(13)).Trim(Chr(&H22)).Trim() <> "" Then
+                    If valv(cvz(13)).Trim(ControlChars.Quote).Trim() <> "" Then
                         ReDim tmpvCard.Address(0)
                         ' The whole cell goes into the second of seven semicolon-separated address
                         ' parts. For example, "Tokyo" is stored as ";Tokyo;;;;;".
                         tmpvCard.Address(0).Item = _
-                            ";" & RevChangeCRLF(valv(cvz(13)).Trim(Chr(&H22)).Trim) & _
+                            ";" & RevChangeCRLF(valv(cvz(13)).Trim(ControlChars.Quote).Trim) & _
                             ";;;;;"
                         If (cvz(14) > -1) AndAlso (cvz(14) <= valv.Length - 1) Then
-                            If valv(cvz(14)).Trim(Chr(&H22)).Trim() <> "" Then
+                            If valv(cvz(14)).Trim(ControlChars.Quote).Trim() <> "" Then
                                 tmpvCard.Address(0).Types = _
-                                    valv(cvz(14)).Trim(Chr(&H22)).Trim().Split(";")
+                                    valv(cvz(14)).Trim(ControlChars.Quote).Trim().Split(";")
                             End If
                         End If
                     End If
                 End If
 
                 If (cvz(15) > -1) AndAlso (cvz(15) <= valv.Length - 1) Then
-                    If valv(cvz(15)).Trim(Chr(&H22)).Trim() <> "" Then
+                    If valv(cvz(15)).Trim(ControlChars.Quote).Trim() <> "" Then
                         If tmpvCard.Address Is Nothing Then
                             ReDim tmpvCard.Address(0)
                         Else
                             ReDim Preserve tmpvCard.Address(tmpvCard.Address.Length)
                         End If
                         tmpvCard.Address(tmpvCard.Address.Length - 1).Item = _
-                            ";" & RevChangeCRLF(valv(cvz(15)).Trim(Chr(&H22)).Trim) & _
+                            ";" & RevChangeCRLF(valv(cvz(15)).Trim(ControlChars.Quote).Trim) & _
                             ";;;;;"
                         If (cvz(16) > -1) AndAlso (cvz(16) <= valv.Length - 1) Then
-                            If valv(cvz(16)).Trim(Chr(&H22)).Trim() <> "" Then
+                            If valv(cvz(16)).Trim(ControlChars.Quote).Trim() <> "" Then
                                 tmpvCard.Address(tmpvCard.Address.Length - 1).Types = _
-                                    valv(cvz(16)).Trim(Chr(&H22)).Trim().Split(";")
+                                    valv(cvz(16)).Trim(ControlChars.Quote).Trim().Split(";")
                             End If
                         End If
                     End If
                 End If
 
                 If (cvz(17) > -1) AndAlso (cvz(17) <= valv.Length - 1) Then
-                    If valv(cvz(17)).Trim(Chr(&H22)).Trim() <> "" Then
+                    If valv(cvz(17)).Trim(ControlChars.Quote).Trim() <> "" Then
                         If tmpvCard.Address Is Nothing Then
                             ReDim tmpvCard.Address(0)
                         Else
                             ReDim Preserve tmpvCard.Address(tmpvCard.Address.Length)
                         End If
                         tmpvCard.Address(tmpvCard.Address.Length - 1).Item = _
-                            ";" & RevChangeCRLF(valv(cvz(17)).Trim(Chr(&H22)).Trim) & _
+                            ";" & RevChangeCRLF(valv(cvz(17)).Trim(ControlChars.Quote).Trim) & _
                             ";;;;;"
                         If (cvz(18) > -1) AndAlso (cvz(18) <= valv.Length - 1) Then
-                            If valv(cvz(18)).Trim(Chr(&H22)).Trim() <> "" Then
+                            If valv(cvz(18)).Trim(ControlChars.Quote).Trim() <> "" Then
                                 tmpvCard.Address(tmpvCard.Address.Length - 1).Types = _
-                                    valv(cvz(18)).Trim(Chr(&H22)).Trim().Split(";")
+                                    valv(cvz(18)).Trim(ControlChars.Quote).Trim().Split(";")
                             End If
                         End If
                     End If
                 End If
 
                 If (cvz(19) > -1) AndAlso (cvz(19) <= valv.Length - 1) Then
-                    If valv(cvz(19)).Trim(Chr(&H22)).Trim() <> "" Then
+                    If valv(cvz(19)).Trim(ControlChars.Quote).Trim() <> "" Then
                         ReDim tmpvCard.eMails(0)
-                        tmpvCard.eMails(0).Item = valv(cvz(19)).Trim(Chr(&H22)).Trim
+                        tmpvCard.eMails(0).Item = valv(cvz(19)).Trim(ControlChars.Quote).Trim
                         If (cvz(20) > -1) AndAlso (cvz(20) <= valv.Length - 1) Then
-                            If valv(cvz(20)).Trim(Chr(&H22)).Trim() <> "" Then
+                            If valv(cvz(20)).Trim(ControlChars.Quote).Trim() <> "" Then
                                 tmpvCard.eMails(0).Types = _
-                                    valv(cvz(20)).Trim(Chr(&H22)).Trim().Split(";")
+                                    valv(cvz(20)).Trim(ControlChars.Quote).Trim().Split(";")
                             End If
                         End If
                     End If
                 End If
 
                 If (cvz(21) > -1) AndAlso (cvz(21) <= valv.Length - 1) Then
-                    If valv(cvz(21)).Trim(Chr(&H22)).Trim() <> "" Then
+                    If valv(cvz(21)).Trim(ControlChars.Quote).Trim() <> "" Then
                         If tmpvCard.eMails Is Nothing Then
                             ReDim tmpvCard.eMails(0)
                         Else
                             ReDim Preserve tmpvCard.eMails(tmpvCard.eMails.Length)
                         End If
                         tmpvCard.eMails(tmpvCard.eMails.Length - 1).Item = _
-                            valv(cvz(21)).Trim(Chr(&H22)).Trim
+                            valv(cvz(21)).Trim(ControlChars.Quote).Trim
                         If (cvz(22) > -1) AndAlso (cvz(22) <= valv.Length - 1) Then
-                            If valv(cvz(22)).Trim(Chr(&H22)).Trim() <> "" Then
+                            If valv(cvz(22)).Trim(ControlChars.Quote).Trim() <> "" Then
                                 tmpvCard.eMails(tmpvCard.eMails.Length - 1).Types = _
-                                    valv(cvz(22)).Trim(Chr(&H22)).Trim().Split(";")
+                                    valv(cvz(22)).Trim(ControlChars.Quote).Trim().Split(";")
                             End If
                         End If
                     End If
                 End If
 
                 If (cvz(23) > -1) AndAlso (cvz(23) <= valv.Length - 1) Then
-                    If valv(cvz(23)).Trim(Chr(&H22)).Trim() <> "" Then
+                    If valv(cvz(23)).Trim(ControlChars.Quote).Trim() <> "" Then
                         If tmpvCard.eMails Is Nothing Then
                             ReDim tmpvCard.eMails(0)
                         Else
                             ReDim Preserve tmpvCard.eMails(tmpvCard.eMails.Length)
                         End If
                         tmpvCard.eMails(tmpvCard.eMails.Length - 1).Item = _
-                            valv(cvz(23)).Trim(Chr(&H22)).Trim
+                            valv(cvz(23)).Trim(ControlChars.Quote).Trim
                         If (cvz(24) > -1) AndAlso (cvz(24) <= valv.Length - 1) Then
-                            If valv(cvz(24)).Trim(Chr(&H22)).Trim() <> "" Then
+                            If valv(cvz(24)).Trim(ControlChars.Quote).Trim() <> "" Then
                                 tmpvCard.eMails(tmpvCard.eMails.Length - 1).Types = _
-                                    valv(cvz(24)).Trim(Chr(&H22)).Trim().Split(";")
+                                    valv(cvz(24)).Trim(ControlChars.Quote).Trim().Split(";")
                             End If
                         End If
                     End If
                 End If
 
                 If (cvz(25) > -1) AndAlso (cvz(25) <= valv.Length - 1) Then
-                    tmpvCard.URL = valv(cvz(25)).Trim(Chr(&H22)).Trim()
+                    tmpvCard.URL = valv(cvz(25)).Trim(ControlChars.Quote).Trim()
                 End If
 
                 If (cvz(26) > -1) AndAlso (cvz(26) <= valv.Length - 1) Then
-                    tmpvCard.Role = valv(cvz(26)).Trim(Chr(&H22)).Trim()
+                    tmpvCard.Role = valv(cvz(26)).Trim(ControlChars.Quote).Trim()
                 End If
 
                 If (cvz(27) > -1) AndAlso (cvz(27) <= valv.Length - 1) Then
                     ' Only the length is checked: the first 8 characters are cut as YYYYMMDD, but
                     ' the value is stored unchanged. "19900102" passes, "1990-1-2" (8 characters)
                     ' also passes, and an empty or shorter cell throws.
-                    Dim bday As String = valv(cvz(27)).Trim(Chr(&H22)).Trim()
+                    Dim bday As String = valv(cvz(27)).Trim(ControlChars.Quote).Trim()
                     Dim bdayY As String
                     Dim bdayM As String
                     Dim bdayD As String
@@ -313,18 +313,18 @@ Partial Public Class vce
                 End If
 
                 If (cvz(28) > -1) AndAlso (cvz(28) <= valv.Length - 1) Then
-                    tmpvCard.Rev = valv(cvz(28)).Trim(Chr(&H22)).Trim()
+                    tmpvCard.Rev = valv(cvz(28)).Trim(ControlChars.Quote).Trim()
                 End If
 
                 If (cvz(29) > -1) AndAlso (cvz(29) <= valv.Length - 1) Then
-                    tmpvCard.XHobby = RevChangeCRLF(valv(cvz(29)).Trim(Chr(&H22)).Trim())
+                    tmpvCard.XHobby = RevChangeCRLF(valv(cvz(29)).Trim(ControlChars.Quote).Trim())
                 End If
 
                 ' Every card gets a group number. Both an unmapped column and an empty cell give
                 ' group 0.
                 tmpvCard.XGno = "0"
                 If (cvz(30) > -1) AndAlso (cvz(30) <= valv.Length - 1) Then
-                    Dim tmpGNO As String = valv(cvz(30)).Trim(Chr(&H22)).Trim
+                    Dim tmpGNO As String = valv(cvz(30)).Trim(ControlChars.Quote).Trim
 
                     If tmpGNO = "" Then
                         tmpGNO = "0"
@@ -349,31 +349,31 @@ Partial Public Class vce
                 End If
 
                 If (cvz(31) > -1) AndAlso (cvz(31) <= valv.Length - 1) Then
-                    tmpvCard.XConstellation = valv(cvz(31)).Trim(Chr(&H22)).Trim()
+                    tmpvCard.XConstellation = valv(cvz(31)).Trim(ControlChars.Quote).Trim()
                 End If
 
                 If (cvz(32) > -1) AndAlso (cvz(32) <= valv.Length - 1) Then
-                    tmpvCard.XBloodtype = valv(cvz(32)).Trim(Chr(&H22)).Trim()
+                    tmpvCard.XBloodtype = valv(cvz(32)).Trim(ControlChars.Quote).Trim()
                 End If
                 ' PUBLIC is the default only when the column is unmapped. A mapped but empty cell
                 ' overrides it with "".
                 tmpvCard.vcClass = "PUBLIC"
                 If (cvz(33) > -1) AndAlso (cvz(33) <= valv.Length - 1) Then
-                    tmpvCard.vcClass = valv(cvz(33)).Trim(Chr(&H22)).Trim()
+                    tmpvCard.vcClass = valv(cvz(33)).Trim(ControlChars.Quote).Trim()
                 End If
 
 
                 If (cvz(34) > -1) AndAlso (cvz(34) <= valv.Length - 1) Then
-                    tmpvCard.Geo = valv(cvz(34)).Trim(Chr(&H22)).Trim()
+                    tmpvCard.Geo = valv(cvz(34)).Trim(ControlChars.Quote).Trim()
                 End If
 
                 If (cvz(35) > -1) AndAlso (cvz(35) <= valv.Length - 1) Then
-                    tmpvCard.Categories = valv(cvz(35)).Trim(Chr(&H22)).Trim()
+                    tmpvCard.Categories = valv(cvz(35)).Trim(ControlChars.Quote).Trim()
                 End If
 
 
                 If (cvz(36) > -1) AndAlso (cvz(36) <= valv.Length - 1) Then
-                    tmpvCard.Note = RevChangeCRLF(valv(cvz(36)).Trim(Chr(&H22)).Trim)
+                    tmpvCard.Note = RevChangeCRLF(valv(cvz(36)).Trim(ControlChars.Quote).Trim)
                 End If
 
 
