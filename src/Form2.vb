@@ -389,14 +389,10 @@ Public Class Form2
 
         '誕生日
         If vcd.BirthDay IsNot Nothing AndAlso vcd.BirthDay <> "" Then
-            Dim s As String
             ' Fixed positions yyyyMMdd, so BirthDay needs at least 8 characters.
-            s = vcd.BirthDay.Substring(0, 4)
-            Me.txtBYEAR.Text = s
-            s = vcd.BirthDay.Substring(4, 2)
-            Me.txtBMONTH.Text = s
-            s = vcd.BirthDay.Substring(6, 2)
-            Me.txtBDAY.Text = s
+            Me.txtBYEAR.Text = vcd.BirthDay.Substring(0, 4)
+            Me.txtBMONTH.Text = vcd.BirthDay.Substring(4, 2)
+            Me.txtBDAY.Text = vcd.BirthDay.Substring(6, 2)
         End If
 
         '星座
@@ -744,14 +740,13 @@ Public Class Form2
 
                 PrintLine(fp, "mapserver script ver=""1.0"";")
                 PrintLine(fp, "point" & vbTab & "oid=""0""")
-                Dim tmp, tmp2 As String
+                Dim tmp As String
                 tmp = "pos=""" & WTPosition.N(0) & "/" & WTPosition.N(1) & "/" & WTPosition.N(2) & "." & WTPosition.N(3)
                 tmp = tmp & "," & WTPosition.E(0) & "/" & WTPosition.E(1) & "/" & WTPosition.E(2) & "." & WTPosition.E(3) & """"
                 PrintLine(fp, tmp)
                 PrintLine(fp, "layerspec=""10000""")
                 If Me.txtURL.Text <> "" Then
-                    tmp2 = "str= " & Me.txtURL.Text & " "
-                    PrintLine(fp, tmp2)
+                    PrintLine(fp, "str= " & Me.txtURL.Text & " ")
                 End If
                 If Me.txtADDRESS.Text <> "" Then
                     Dim sb As New System.Text.StringBuilder

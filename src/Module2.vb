@@ -363,10 +363,9 @@ Module Module2
     ''' <returns>一時ファイル名</returns>
     ''' <remarks>Base64の文字列をデコードして一時ファイルに保存する</remarks>
     Public Function Base64Decode(ByVal b64 As String) As String
-        Dim txt As String = b64
         ' Decoding runs before the temp file is created, so invalid Base64 throws FormatException
         ' and leaves no file. FromBase64String ignores white space, so folded lines decode as one.
-        Dim b64Byte() As Byte = Convert.FromBase64String(txt)             '文字列をByte配列に変換
+        Dim b64Byte() As Byte = Convert.FromBase64String(b64)             '文字列をByte配列に変換
         ' GetTempFileName creates a new empty file on each call; the caller must delete it.
         Dim TempFileName As String = Path.GetTempFileName()         '一時ファイル名を取得
         Dim fs As New FileStream(TempFileName, FileMode.Create, FileAccess.Write)
@@ -385,10 +384,9 @@ Module Module2
         Dim fs As New FileStream(InFileName, FileMode.Open, FileAccess.Read)
         ' The whole file is read into memory, so its length must fit in an Integer.
         Dim ba As Byte() = New Byte(fs.Length - 1) {}
-        Dim n As Long = fs.Read(ba, 0, CType(fs.Length, Integer))
+        fs.Read(ba, 0, CType(fs.Length, Integer))
         fs.Close()
-        Dim txt As String = Convert.ToBase64String(ba)
-        Return txt
+        Return Convert.ToBase64String(ba)
 
     End Function
 

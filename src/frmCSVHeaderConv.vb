@@ -146,7 +146,6 @@ Public Class frmCSVHeaderConv
     End Function
 
     Private Sub ListView1_ItemCheck(ByVal sender As Object, ByVal e As System.Windows.Forms.ItemCheckEventArgs) Handles ListView1.ItemCheck
-        Dim i, j As Integer
         ' Only checking an empty row opens the dialog. If nothing gets assigned, the check is
         ' undone.
         If e.CurrentValue = CheckState.Unchecked Then

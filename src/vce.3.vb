@@ -559,8 +559,7 @@ Partial Public Class vce
             Next
         ElseIf (ToolBar1.Buttons(frmMainButtons.KANA).Pushed = True) Then
             ChangeDispMode(eDispMode.KANA)
-            Dim sTMP As String = vcd.SortString
-            Dim s As String = TopCharConv(sTMP)
+            Dim s As String = TopCharConv(vcd.SortString)
 
             Dim i As Integer
             For i = 0 To TabControl1.TabPages.Count - 1

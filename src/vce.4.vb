@@ -639,8 +639,7 @@ Partial Public Class vce
             For i As Integer = 1 To st.Length - 1
                 st2(i - 1) = st(i)
             Next
-            Dim joinstr As String = Join(st2, ":")
-            Return joinstr
+            Return Join(st2, ":")
         End If
     End Function
 

@@ -211,8 +211,7 @@ R200:
             Return rt
         Finally
             ' An exception while reading still closes the file and gives the window back.
-            Dim fn() As Integer = {fno}
-            FileClose(fn)
+            FileClose(fno)
             subAllRestore()
         End Try
     End Function
@@ -421,8 +420,7 @@ R200:
             Return rt
         Finally
             ' An exception while reading still closes the file and gives the window back.
-            Dim fn() As Integer = {fno}
-            FileClose(fn)
+            FileClose(fno)
             subAllRestore()
         End Try
     End Function
@@ -516,8 +514,7 @@ lbl_continue:
             End If
         End While
 
-        Dim fn() As Integer = {fno}
-        FileClose(fn)
+        FileClose(fno)
         Exit Function
     End Function
     Private Sub OpenSub()
@@ -543,7 +540,7 @@ lbl_continue:
         Me.OpenFileDialog1.FilterIndex = 1
         If dn <> "" Then Me.OpenFileDialog1.InitialDirectory = dn
         If Me.OpenFileDialog1.ShowDialog() = DialogResult.OK Then
-            Reg("Path") = Path.GetDirectoryName(Me.OpenFileDialog1.FileName) '#9-3
+            Reg("Path") = Path.GetDirectoryName(Me.OpenFileDialog1.FileName)
             fname = Me.OpenFileDialog1.FileName
             Dim Model As Models = CheckModels(Me.OpenFileDialog1.FileName)
             Select Case Model

@@ -67,9 +67,8 @@ Partial Public Class vce
         Dim hmss() As String
         Dim i As Integer
 
-        Dim verString As String = ProductVersion
         Dim splitVer() As String
-        splitVer = verString.Split(".")
+        splitVer = ProductVersion.Split(".")
 
         Me.Text = Me.ProductName & "  Ver " & _
                     splitVer(0) & "." & splitVer(1) & VerBeta
@@ -173,9 +172,8 @@ Partial Public Class vce
 
     Private Sub subEdit()
         If ListView1.SelectedIndices.Count > 0 Then
-            Dim i, j As Integer
+            Dim i As Integer
             ' Only the first selected row is edited.
-            j = ListView1.SelectedIndices.Item(0)
             Dim sel As String = ListView1.SelectedItems.Item(0).SubItems(0).Text
 
             For i = 0 To vcds.Count - 1
@@ -482,10 +480,9 @@ Partial Public Class vce
         End If
 
         'ゴミファイルは削除
-        Dim emn As Exception
         Try
             System.IO.File.Delete(MapTmpFile)
-        Catch emn
+        Catch
         End Try
     End Sub
 

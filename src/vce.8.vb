@@ -10,8 +10,6 @@ Partial Public Class vce
 
     Private Function ReadvCSV(ByVal csvf As String, ByRef ercd As Integer) As ArrayList
         Dim csvfn As Integer = FreeFile()
-        Dim inDlm As String = ";:" '区切り文字の設定
-        Dim indlmc() As Char = inDlm.ToCharArray()
         Dim oneline As String
         Dim linev() As String
         Dim valv() As String
@@ -50,7 +48,6 @@ Partial Public Class vce
             ' Every block below skips unmapped fields and rows too short to reach the mapped
             ' column, so short rows never throw.
             Dim cvz() As Integer = conv.indexes
-            Dim x As Integer = 0
             ' Once the mapping is accepted, ercd stays 0 even when a bad row later makes the
             ' function return Nothing. Callers must test the result for Nothing rather than rely
             ' on ercd.
@@ -421,7 +418,6 @@ Partial Public Class vce
 
     Private Sub inCSV()
 
-        Dim fnm As String
         Dim ercd As Integer
 
 
@@ -453,7 +449,6 @@ Partial Public Class vce
             ' The folder is saved before the file is read, so it is remembered even when the
             ' import fails. For example, C:\data\a.csv stores C:\data.
             config.Item("Path") = Path.GetDirectoryName(OpenFileDialog1.FileName)
-            fnm = OpenFileDialog1.FileName
             Dim readvcds As ArrayList = ReadvCSV(OpenFileDialog1.FileName, ercd)
             ' On failure the remaining steps are skipped, so the cards, menus, toolbar and list
             ' keep their previous state.
