@@ -1443,7 +1443,7 @@ Public Class Form2
         End If
     End Sub
 
-    Private Sub chkSeacret_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles chkSecret.CheckedChanged
+    Private Sub chkSecret_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles chkSecret.CheckedChanged
         Me.ChangeFlag = True
         Me.cmdOK.Enabled = True
     End Sub
